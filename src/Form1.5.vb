@@ -45,7 +45,7 @@ Partial Public Class Form1
                     .MCU_Index = CStr(DS.Tables(0).Rows(i - 1).Item("MCU_Index"))                          '配套仪器序号
                     .CGQ_TYPE = CStr(DS.Tables(0).Rows(i - 1).Item("CGQ_TYPE"))                            '传感器型号
 
-                    .CGQ_WZ = CStr(IIf(IsDBNull(DS.Tables(0).Rows(i - 1).Item("CGQ_WZ")), "", Trim(CStr(DS.Tables(0).Rows(i - 1).Item("CGQ_WZ")))))         '传感器位置
+                    .CGQ_WZ = CStr(If(IsDBNull(DS.Tables(0).Rows(i - 1).Item("CGQ_WZ")), "", Trim(CStr(DS.Tables(0).Rows(i - 1).Item("CGQ_WZ")))))         '传感器位置
                     ' MIN, MAX, MCU_Index, CGQ_TYPE and CGQ_DW have no DBNull check. A null value
                     ' throws, and the catch then skips every remaining step of this method.
                     .CGQ_MIN = CDbl(DS.Tables(0).Rows(i - 1).Item("CGQ_MIN"))
@@ -63,7 +63,7 @@ Partial Public Class Form1
                     .CGQ_T0 = CDbl(IIf(IsDBNull(DS.Tables(0).Rows(i - 1).Item("CGQ_T0")), 0, DS.Tables(0).Rows(i - 1).Item("CGQ_T0")))
                     .CGQ_DW = CStr(DS.Tables(0).Rows(i - 1).Item("CGQ_DW"))                               '传感器单位
 
-                    .BZ = CStr(IIf(IsDBNull(DS.Tables(0).Rows(i - 1).Item("BZ")), " ", Trim(CStr(DS.Tables(0).Rows(i - 1).Item("BZ")))))                                          '备注
+                    .BZ = CStr(If(IsDBNull(DS.Tables(0).Rows(i - 1).Item("BZ")), " ", Trim(CStr(DS.Tables(0).Rows(i - 1).Item("BZ")))))                                          '备注
                 End With
             Next
             DS.Dispose()
@@ -392,7 +392,7 @@ Partial Public Class Form1
         End Try
     End Sub
 
-    Private Sub TabControl1_Resize(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub TabControl1_Resize(ByVal sender As Object, ByVal e As EventArgs) Handles TabControl1.Resize
         Try
             Chart1.Width = TabControl1.Width - 20
             Chart1.Height = TabControl1.Height - 20

@@ -105,7 +105,7 @@ Partial Public Class Form1
         End Try
     End Sub
 
-    Private Sub Chart1_MouseClick(sender As Object, e As MouseEventArgs)
+    Private Sub Chart1_MouseClick(sender As Object, e As MouseEventArgs) Handles Chart1.MouseClick
         Try
             If e.Button = MouseButtons.Right Then
                 ContextMenuStrip1.Show(Chart1, e.Location)

@@ -1,0 +1,22 @@
+Public Class MCU_SET_P
+    Inherits Form
+End Class
+Public Class MCU_SET_CZ
+    Inherits Form
+    Public DataStr As String
+End Class
+Public Class Data_DS
+    Inherits Form
+End Class
+Public Class Data_DS_CYJG
+    Inherits Form
+End Class
+Public Class Data_Serch
+    Inherits Form
+End Class
+Public Class S_SJZD
+    Inherits Form
+End Class
+Public Class AboutBox1
+    Inherits Form
+End Class
