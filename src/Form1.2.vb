@@ -397,7 +397,7 @@ Partial Public Class Form1
                     myMCU(I).Net_IP = ""
                     myMCU(I).Net_Port = ""
                     O_CONN = New OleDbCommand
-                    O_CONN.CommandText = "delete from s_mcu_sta where mcu_no=?"
+                    O_CONN.CommandText = "delete from mcu_sta where mcu_no=?"
                     O_CONN.Parameters.AddWithValue("?", myMCU(I).MCU_NO & "")
                     O_CONN.Connection = CONN
                     O_CONN.ExecuteNonQuery()

@@ -499,7 +499,7 @@ Partial Public Class Form1
                                 If InStr(Mtr, "Switch" + MCU_SEN(a).MCU_DH + "=") > 0 Then
 
                                     Dim T As String = ""
-                                    For i = InStr(Mtr, "Switch=") + 6 To Mtr.Length
+                                    For i = InStr(Mtr, "Switch=") + 7 To Mtr.Length
                                         If Mid(Mtr, i, 1) <> " " Then
                                             T = T + Mid(Mtr, i, 1)
                                         Else
@@ -507,7 +507,7 @@ Partial Public Class Form1
                                         End If
                                     Next
                                     ' D_KG holds the switch state as a string of binary digits.
-                                    MCU_SEN(a).D_KG = Convert.ToString(Convert.ToInt32(T.ToString("X4"), 16), 2)
+                                    MCU_SEN(a).D_KG = Convert.ToString(Convert.ToInt32(T, 16), 2)
                                 End If
 
                                 If InStr(Mtr, "T" + MCU_SEN(a).MCU_DH + "=") > 0 Then

@@ -42,8 +42,11 @@ Namespace Global.System.Data.OleDb
             Inner.Open()
         End Sub
 
+        ' Waits for a command that another thread is running on the connection.
         Public Sub Close()
-            Inner.Close()
+            SyncLock Inner
+                Inner.Close()
+            End SyncLock
         End Sub
     End Class
 

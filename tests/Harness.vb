@@ -71,6 +71,7 @@ Public MustInherit Class Harness
         Main.InitBW()
         Main.myServer = New MCU.TCPServer(Port, UBound(MCU.Module1.MCU_SEN, 1), 4096, 1444)
         Main.myServer.StartServer()
+        Main.myPlayer = New Media.SoundPlayer With {.SoundLocation = IO.Directory.GetCurrentDirectory + "\1.wav"}
         Main.InitRW()
         Return Main
     End Function
@@ -108,6 +109,19 @@ Public MustInherit Class Harness
             Thread.Sleep(5)
         End While
         Return condition()
+    End Function
+
+    ''' <summary>A sensor row of s_sen and its station in s_mcu.</summary>
+    Public Shared Sub Sensor(no As String, mk As String, dh As String, index As String, min As Double, max As Double, Optional coefficients As String = "")
+        Sql("insert into s_sen (mcu_no,mcu_mk,mcu_dh,mcu_index,cgq_type,cgq_wz,cgq_min,cgq_max,cgq_dw,bz) values('" & no & "','" & mk & "','" & dh & "','" & index & "','T','W'," & min & "," & max & ",'kPa','')")
+        If coefficients <> "" Then Sql("update s_sen set " & coefficients & " where mcu_no='" & no & "' and mcu_mk='" & mk & "'")
+        Sql("insert into s_mcu (mcu_no) select '" & no & "' where not exists (select 1 from s_mcu where mcu_no='" & no & "')")
+    End Sub
+
+    ''' <summary>A hydrology frame: 0x01, the text, 0x03, then the CRC16 of all before it.</summary>
+    Public Shared Function Hydrology(text As String) As Byte()
+        Dim body = {CByte(1)}.Concat(System.Text.Encoding.ASCII.GetBytes(text)).Concat({CByte(3)}).ToArray()
+        Return body.Concat(System.Text.Encoding.ASCII.GetBytes(MCU.Module1.CRC16(body, 0, body.Length))).ToArray()
     End Function
 
     ''' <summary>A station on loopback, connected to the test's GPRS port.</summary>

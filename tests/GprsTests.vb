@@ -1,0 +1,110 @@
+Imports MCU
+
+''' <summary>What stations send over GPRS, through TCPServer and Form1.DataArrived.</summary>
+Public Class GprsTests
+    Inherits Harness
+
+    Public Const Frame30 As String = "0100000000010451308010" & ChrW(2) & "0001241215103000ST 0000000001 H TT 2412151030 ZX1 1000 WD1 25.0 PJ 1.5 PT 35.2 LAT 30.5 LON 114.2 VT 12.5 SIG 20 AI 24.0 "
+
+    Private Sub SensorZX()
+        Sensor("0000000001", "ZX", "1", "R-ZX", 0, 500, "cgq_a=0.001,cgq_k1=900,cgq_b=0.5,cgq_t0=20")
+    End Sub
+
+    <Fact>
+    Public Sub RainFrameIsAnsweredStoredAndListed()
+        Sensor("00001", "1", "1", "M-ZXN", 0, 100)
+        Start()
+        Dim lines = Main.ListView1.Items.Count
+        Dim s = Connect()
+        s.Send("Sn=00001 AccRain=12.5mm")
+        Assert.True(WaitFor(Function() Rows("select * from s_bw").Rows.Count = 1))
+        Assert.Equal("$", s.Received)
+        Assert.Equal(12.5, Rows("select d_rain from s_rain where mcu_no='00001'").Rows(0)(0))
+        Assert.StartsWith("53 6E 3D", Rows("select bw from s_bw").Rows(0)(0))
+        Assert.Equal(lines + 1, Main.ListView1.Items.Count)
+    End Sub
+
+    <Fact>
+    Public Sub SensorFrameStoresComputedValueAndAlarm()
+        Sensor("00001", "1", "1", "M-ZXN", 0, 50, "cgq_a=0.5,cgq_k1=1000,cgq_k5=1,cgq_b=0.1,cgq_t0=20,cgq_k2=0")
+        Start()
+        Connect().Send("Sn=00001 T=23.5 Supply=12.6  2024-01-05 10:20 M1ZXN M1=1200 T1=25.0 T8=0 XX")
+        Assert.True(WaitFor(Function() Rows("select * from s_data").Rows.Count = 1))
+        Dim row = Rows("select d_d, d_yx, d_time from s_data").Rows(0)
+        Assert.Equal(100.5, row("d_d"))
+        Assert.Equal("大于最大值", row("d_yx"))
+        Assert.Equal(New DateTime(2024, 1, 5, 10, 20, 0), row("d_time"))
+    End Sub
+
+    <Fact>
+    Public Sub SwitchBlockStoresItsRow()
+        Sensor("00001", "1", "", "M-KGN", 0, 100)
+        Start()
+        Connect().Send("Sn=00001 T=23.5 Supply=12.6  2024-01-05 10:20 M1KGN Switch=00FF T=25.0 W=3.5 XX")
+        Assert.True(WaitFor(Function() Rows("select * from s_data_kgn").Rows.Count = 1))
+        Dim row = Rows("select d_kg, d_t, d_w from s_data_kgn").Rows(0)
+        Assert.Equal("11111111", row("d_kg"))
+        Assert.Equal(25.0, row("d_t"))
+        Assert.Equal(3.5, row("d_w"))
+    End Sub
+
+    <Fact>
+    Public Sub HydrologyFrameIsStoredAndAcknowledged()
+        SensorZX()
+        Start()
+        Dim s = Connect()
+        s.Send(Hydrology(Frame30))
+        Assert.True(WaitFor(Function() Rows("select * from s_bw").Rows.Count = 1))
+        Dim data = Rows("select d_d, d_gnm, d_time from s_data").Rows(0)
+        Assert.Equal(192.5, data("d_d"))
+        Assert.Equal("30", data("d_gnm"))
+        Assert.Equal(New DateTime(2024, 12, 15, 10, 30, 0), data("d_time"))
+        Dim rain = Rows("select d_rain, d_acc from s_rain").Rows(0)
+        Assert.Equal({1.5, 35.2}, {rain(0), rain(1)})
+        Dim place = Rows("select lat, lon from s_lon_lat").Rows(0)
+        Assert.Equal({30.5, 114.2}, {place(0), place(1)})
+        Assert.Equal("在线", Rows("select line from mcu_sta where mcu_no='0000000001'").Rows(0)(0))
+        Assert.Equal(1, Rows("select * from s_data_sta").Rows.Count)
+        Assert.True(WaitFor(Function() s.Received.Contains("0000000001010451378010")))
+    End Sub
+
+    <Fact>
+    Public Sub HydrologyFrameWithWrongCrcStoresNothing()
+        SensorZX()
+        Start()
+        Dim frame = Hydrology(Frame30)
+        frame(frame.Length - 1) = Asc("0") + (frame(frame.Length - 1) + 1) Mod 10
+        Dim s = Connect()
+        s.Send(frame)
+        Assert.True(WaitFor(Function() s.Received = "$"))
+        Main.WaitT(1)
+        Assert.Equal(0, Rows("select * from s_data").Rows.Count + Rows("select * from s_bw").Rows.Count)
+    End Sub
+
+    <Fact>
+    Public Sub HeartbeatMarksStationOnlineAndDisconnectOffline()
+        SensorZX()
+        Sql("insert into s_mcu_name values('0000000001','一号站','13800000001')")
+        Start()
+        Dim s = Connect()
+        s.Send("HB 13800000001")
+        Assert.True(WaitFor(Function() Rows("select * from mcu_sta").Rows.Count = 1))
+        Assert.Equal("在线", myMCU(1).Net_state)
+        s.Dispose()
+        Assert.True(WaitFor(Function() myMCU(1).Net_state = "不在线"))
+        Assert.True(WaitFor(Function() Rows("select line from mcu_sta").Rows.Cast(Of DataRow).Select(Function(r) r(0)).SequenceEqual({"不在线"})))
+    End Sub
+
+    <Fact>
+    Public Sub HydrologyFrameIsForwardedToTheRemoteDatabase()
+        SensorZX()
+        Sql("insert into s_ttable values('0000000001-ZX-1','应力-gpm_stress',7)")
+        Microsoft.Win32.Registry.CurrentUser.OpenSubKey("MCU_SEN", True).SetValue("RD_EN", "True")
+        Start()
+        Connect().Send(Hydrology(Frame30))
+        Assert.True(WaitFor(Function() Rows("select * from s_bw").Rows.Count = 1))
+        Dim stress = Rows("select monitoring_position, value from gpm_stress", RemoteDb).Rows(0)
+        Assert.Equal({7.0, 192.5}, {CDbl(stress(0)), stress(1)})
+        Assert.Equal(35.2, Rows("select acc from tdm_rainfall where monitoring_position=7", RemoteDb).Rows(0)(0))
+    End Sub
+End Class
