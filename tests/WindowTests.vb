@@ -1,0 +1,52 @@
+Imports MCU
+
+''' <summary>The main window: the sensor tree, the grid and chart, the message list, the title bar.</summary>
+Public Class WindowTests
+    Inherits Harness
+
+    <Fact>
+    Public Sub ChoosingASensorShowsItsReadingsAndTheRootTheNewest()
+        Sensor("00001", "1", "1", "M-ZXN", 0, 100)
+        Sensor("00002", "1", "1", "M-ZXN", 0, 100)
+        For Each r In {"'00001','2024-01-05 10:00',1", "'00001','2024-01-05 11:00',2", "'00002','2024-01-05 12:00',3"}
+            Sql("insert into s_data (mcu_no,mcu_mk,mcu_dh,d_time,d_d) values(" & r.Replace(",'2024", ",'1','1','2024") & ")")
+        Next
+        Start()
+        Dim sensor1 = Main.TreeView1.Nodes(0).Nodes(0)
+        Call_("TreeView1_AfterSelect", Main.TreeView1, New TreeViewEventArgs(sensor1))
+        Assert.Equal(2, Main.DataGridView1.Rows.Count)
+        Assert.Equal("00001", Main.DataGridView1.Rows(0).Cells("MCU编号").Value)
+        Main.TabControl1.SelectedTab = Main.TabPage2
+        Call_("TreeView1_AfterSelect", Main.TreeView1, New TreeViewEventArgs(sensor1))
+        Assert.Equal({2.0, 1.0}, Main.Chart1.Series("D").Points.Select(Function(p) p.YValues(0)))
+        Main.TabControl1.SelectedTab = Main.TabPage1
+        Call_("TreeView1_AfterSelect", Main.TreeView1, New TreeViewEventArgs(Main.TreeView1.Nodes(0)))
+        Assert.Equal(3, Main.DataGridView1.Rows.Count)
+        Assert.Equal("00002", Main.DataGridView1.Rows(0).Cells("设备编号").Value)
+    End Sub
+
+    <Fact>
+    Public Sub DoubleClickedMessageOpensDecoded()
+        Sql("insert into s_bw values('2024-01-05 10:00','53 6E 3D 31')")
+        Start()
+        Dim listHandle = Main.ListView1.Handle
+        Main.ListView1.Items(0).Selected = True
+        Assert.Equal(1, Main.ListView1.SelectedItems.Count)
+        CloseBoxes(Sub() Call_("ListView1_DoubleClick", Main.ListView1, EventArgs.Empty))
+        Assert.Equal("53 6E 3D 31", MCU.My.MyProject.Forms.MsgF.Mytxt)
+        Assert.Equal("Sn=1", MCU.My.MyProject.Forms.MsgF.TextBox1.Text)
+    End Sub
+
+    <Fact>
+    Public Sub TitleBarPicturesMaximizeRestoreAndMinimize()
+        Start()
+        Main.WindowState = FormWindowState.Normal
+        Call_("PictureBox3_Click", Main.PictureBox3, EventArgs.Empty)
+        Assert.Equal(FormWindowState.Maximized, Main.WindowState)
+        Call_("PictureBox3_Click", Main.PictureBox3, EventArgs.Empty)
+        Assert.Equal(FormWindowState.Normal, Main.WindowState)
+        Call_("PictureBox2_Click", Main.PictureBox2, EventArgs.Empty)
+        Assert.Equal(FormWindowState.Minimized, Main.WindowState)
+        Main.WindowState = FormWindowState.Normal
+    End Sub
+End Class
