@@ -230,6 +230,7 @@ Partial Public Class Form1
         End Try
     End Sub
     Private Sub 数据转发设置ToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles 数据转发设置ToolStripMenuItem.Click
+        RTU_SET.ShowDialog()
         recountDValue()
     End Sub
     '-----------------------------集中器开闸------------------------------

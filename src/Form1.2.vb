@@ -70,6 +70,7 @@ Partial Public Class Form1
                 ' is started.
                 Exit Sub
             End Try
+            LoginForm1.ShowDialog()
 
             ' The remote database is opened only when RD_EN is set. If that fails, Load also stops
             ' before any port opens.

@@ -231,7 +231,17 @@ Partial Public Class Form1
     End Sub
 
     Private Sub 重启服务ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 重启服务ToolStripMenuItem.Click
-
+        Try
+            myServer.CloseAllClient()
+            myServer.Close()
+            myServer = New TCPServer(GPRS_Port, UBound(MCU_SEN, 1), 4096, 1444)
+            myServer.StartServer()
+            ToolStripStatusLabel3.Text = " GPRS通信端口" & GPRS_Port & " 服务已打开"
+            log.Info(" GPRS通信端口" & GPRS_Port & " 服务已打开")
+        Catch ex As Exception
+            ToolStripStatusLabel3.Text = " GPRS通信端口" & GPRS_Port & " 服务打开失败，请重试！"
+            log.Error(" GPRS通信端口" & GPRS_Port & " 服务打开失败，请重试！" & ex.ToString())
+        End Try
     End Sub
 
     Private Sub MCUToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MCUToolStripMenuItem.Click

@@ -29,6 +29,7 @@ Public Class TCPServer
 
     Public Sub StartServer()
         myListener = New TcpListener(IPAddress.Any, myPort)
+        myListener.Server.SetSocketOption(SocketOptionLevel.Socket, SocketOptionName.ReuseAddress, True)
         myListener.Start()
         Dim T As New Thread(AddressOf AcceptClients) With {.IsBackground = True}
         T.Start()
@@ -103,8 +104,12 @@ Public Class TCPServer
     Public Sub CloseAllClient()
         SyncLock myClients
             For Each client As TcpClient In myClients
-                client.Client.Shutdown(SocketShutdown.Both)
-                client.Close()
+                Try
+                    client.Client.Shutdown(SocketShutdown.Both)
+                    client.Close()
+                Catch ex As System.Exception
+                    RaiseEvent Exception(ex)
+                End Try
             Next
         End SyncLock
     End Sub

@@ -65,6 +65,7 @@ Public MustInherit Class Harness
             Main.RCONN.Open()
         End If
         GetType(MCU.Form1).GetField("Key2", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(Main, key)
+        Main.GPRS_Port = key.GetValue("G_Port")
         Main.InitStation()
         Call_("InitTree")
         Call_("InitGrid")
@@ -131,14 +132,29 @@ Public MustInherit Class Harness
         Return s
     End Function
 
-    ''' <summary>Closes a modal box that the code under test opens, and returns its text.</summary>
-    Public Shared Function CloseBoxes(action As Action) As List(Of String)
+    ''' <summary>
+    ''' Runs an action that opens modal windows: each message box is read and closed; any other
+    ''' modal window is handed to onDialog (on the window's own modal loop), then closed.
+    ''' Returns the messages.
+    ''' </summary>
+    Public Shared Function Modal(action As Action, Optional onDialog As Action(Of Form) = Nothing) As List(Of String)
         Dim texts As New List(Of String)
+        Dim handled As New HashSet(Of Form)
         Dim timer As New Windows.Forms.Timer With {.Interval = 50}
         AddHandler timer.Tick, Sub()
                                    For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-                                       If f.Modal Then
-                                           texts.Add(String.Join(" ", f.Controls.Cast(Of Control).Select(Function(c) c.Text)))
+                                       If Not f.Modal OrElse handled.Contains(f) Then Continue For
+                                       handled.Add(f)
+                                       Dim text = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+                                       If text IsNot Nothing Then
+                                           texts.Add(text.GetValue(f))
+                                           f.Close()
+                                       ElseIf onDialog IsNot Nothing Then
+                                           f.BeginInvoke(Sub()
+                                                             onDialog(f)
+                                                             f.Close()
+                                                         End Sub)
+                                       Else
                                            f.Close()
                                        End If
                                    Next

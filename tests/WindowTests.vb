@@ -32,21 +32,25 @@ Public Class WindowTests
         Dim listHandle = Main.ListView1.Handle
         Main.ListView1.Items(0).Selected = True
         Assert.Equal(1, Main.ListView1.SelectedItems.Count)
-        CloseBoxes(Sub() Call_("ListView1_DoubleClick", Main.ListView1, EventArgs.Empty))
+        Modal(Sub() Call_("ListView1_DoubleClick", Main.ListView1, EventArgs.Empty))
         Assert.Equal("53 6E 3D 31", MCU.My.MyProject.Forms.MsgF.Mytxt)
         Assert.Equal("Sn=1", MCU.My.MyProject.Forms.MsgF.TextBox1.Text)
     End Sub
 
     <Fact>
     Public Sub TitleBarPicturesMaximizeRestoreAndMinimize()
-        Start()
-        Main.WindowState = FormWindowState.Normal
-        Call_("PictureBox3_Click", Main.PictureBox3, EventArgs.Empty)
-        Assert.Equal(FormWindowState.Maximized, Main.WindowState)
-        Call_("PictureBox3_Click", Main.PictureBox3, EventArgs.Empty)
-        Assert.Equal(FormWindowState.Normal, Main.WindowState)
-        Call_("PictureBox2_Click", Main.PictureBox2, EventArgs.Empty)
-        Assert.Equal(FormWindowState.Minimized, Main.WindowState)
-        Main.WindowState = FormWindowState.Normal
+        ' A window of its own thread that was never shown, as at the start; another test shows this thread's.
+        Dim states As New List(Of FormWindowState)
+        Dim own As New Threading.Thread(Sub()
+                                            Dim window = MCU.My.MyProject.Forms.Form1
+                                            Dim h = window.Handle
+                                            For Each picture In {"PictureBox3_Click", "PictureBox3_Click", "PictureBox2_Click"}
+                                                Click(window, picture)
+                                                states.Add(window.WindowState)
+                                            Next
+                                        End Sub)
+        own.Start()
+        own.Join()
+        Assert.Equal(New List(Of FormWindowState) From {FormWindowState.Maximized, FormWindowState.Normal, FormWindowState.Minimized}, states)
     End Sub
 End Class
