@@ -1,6 +1,3 @@
-Public Class MCU_SET_P
-    Inherits Form
-End Class
 Public Class MCU_SET_CZ
     Inherits Form
     Public DataStr As String
