@@ -1,7 +1,3 @@
-Public Class MCU_SET_CZ
-    Inherits Form
-    Public DataStr As String
-End Class
 Public Class Data_DS
     Inherits Form
 End Class

@@ -1,0 +1,53 @@
+Imports MCU
+
+''' <summary>Station commands (MCU_SET_CZ) over loopback, and the answers that come back to the screen.</summary>
+Public Class CommandTests
+    Inherits Harness
+
+    ''' <summary>The station, online through its heartbeat.</summary>
+    Private Function Online(no As String, phone As String) As Station
+        Sensor(no, "ZX", "1", "R-ZX", 0, 500)
+        Sql("insert into s_mcu_name values('" & no & "','站','" & phone & "')")
+        Start()
+        Dim s = Connect()
+        s.Send("HB " & phone)
+        Assert.True(WaitFor(Function() myMCU(1).Net_state = "在线"))
+        Return s
+    End Function
+
+    <Fact>
+    Public Sub EachCommandSendsItsFrameAndTheClockAnswerShows()
+        Dim s = Online("0000000001", "13800000001")
+        Dim screen = MCU.My.MyProject.Forms.MCU_SET_CZ
+        Click(screen, "MCU_SET_CZ_Load")
+        screen.TextBox1.Text = "1 5 10"
+        Dim codes As New List(Of String)
+        For Each button In {"Button1_Click", "Button2_Click", "Button3_Click", "Button4_Click", "Button5_Click", "Button6_Click"}
+            Dim before = s.Received.Length
+            Click(screen, button)
+            Assert.True(WaitFor(Function() s.Received.Length > before))
+            Main.WaitT(1)
+            Dim frame = s.Received.Substring(before)
+            Dim body = frame.Substring(0, frame.Length - 4)
+            Assert.Equal(ChrW(1), frame(0))
+            Assert.Equal(Module1.CRC16(body.Select(Function(c) CByte(AscW(c))).ToArray(), 0, body.Length), frame.Substring(body.Length))
+            codes.Add(frame.Substring(frame.IndexOf("0451") + 4, 2))
+        Next
+        Assert.Equal({"43", "42", "51", "4A", "38", "30"}, codes)
+        Click(screen, "Button3_Click")
+        s.Send(Hydrology("0100000000010451518010" & ChrW(2) & "0000241215103000ST 0000000001 "))
+        Assert.True(WaitFor(Function() screen.TextBox2.Text = CStr(New DateTime(2024, 12, 15, 10, 30, 0))))
+    End Sub
+
+    <Fact>
+    Public Sub McuTextGoesOutAndItsReplyShows()
+        Dim s = Online("00001", "13800000002")
+        Dim screen = MCU.My.MyProject.Forms.MCU_SET_CZ
+        Click(screen, "MCU_SET_CZ_Load")
+        screen.TextBox1.Text = "Info?"
+        Click(screen, "Button7_Click")
+        Assert.True(WaitFor(Function() s.Received.EndsWith("MCU32 00001 Info?" & vbCrLf)))
+        s.Send("MCU32 00001 Ver=1.2")
+        Assert.True(WaitFor(Function() screen.TextBox2.Text = "MCU32 00001 Ver=1.2"))
+    End Sub
+End Class
