@@ -187,6 +187,10 @@ Partial Public Class Form1
                 End If
             End If
             intval = n
+            ' The scheduled report: a collection every Task_MM minutes from Task_Btime to Task_Etime.
+            If Task_run And Now >= Task_Btime And Now <= Task_Etime And Task_MM > 0 Then
+                If DateDiff(DateInterval.Minute, Task_Btime, Now) Mod Task_MM = 0 Then CJ()
+            End If
 
         Catch ex As Exception
             log.[Error](ex.ToString())

@@ -12,6 +12,7 @@ Public Class CommandTests
         Dim s = Connect()
         s.Send("HB " & phone)
         Assert.True(WaitFor(Function() myMCU(1).Net_state = "在线"))
+        Main.WaitT(1)
         Return s
     End Function
 
@@ -46,8 +47,8 @@ Public Class CommandTests
         Click(screen, "MCU_SET_CZ_Load")
         screen.TextBox1.Text = "Info?"
         Click(screen, "Button7_Click")
-        Assert.True(WaitFor(Function() s.Received.EndsWith("MCU32 00001 Info?" & vbCrLf)))
+        Assert.True(WaitFor(Function() s.Received.EndsWith("MCU32 00001 Info?" & vbCrLf)), s.Received)
         s.Send("MCU32 00001 Ver=1.2")
-        Assert.True(WaitFor(Function() screen.TextBox2.Text = "MCU32 00001 Ver=1.2"))
+        Assert.True(WaitFor(Function() screen.TextBox2.Text = "MCU32 00001 Ver=1.2"), screen.TextBox2.Text)
     End Sub
 End Class

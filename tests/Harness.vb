@@ -65,6 +65,9 @@ Public MustInherit Class Harness
             Main.RCONN.Open()
         End If
         GetType(MCU.Form1).GetField("Key2", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(Main, key)
+        Main.checkGPRS_str = False
+        Main.checkRTU_str = False
+        Main.checkSerial_str = False
         Main.GPRS_Port = key.GetValue("G_Port")
         Main.InitStation()
         Call_("InitTree")

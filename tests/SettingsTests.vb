@@ -31,4 +31,23 @@ Public Class SettingsTests
         Assert.True(again.RD_EN.Checked)
         Assert.False(again.S_Port_en.Checked)
     End Sub
+
+    <Fact>
+    Public Sub ScheduledTaskIsSavedAndHoldsAtOnce()
+        Start()
+        Dim task = MCU.My.MyProject.Forms.Data_DS
+        Click(task, "Data_DS_Load")
+        task.CheckBox1.Checked = True
+        task.DateTimePicker1.Value = New DateTime(2026, 1, 1, 8, 0, 0)
+        task.DateTimePicker2.Value = New DateTime(2026, 1, 2, 8, 0, 0)
+        task.TextBox1.Text = "30"
+        Assert.Equal({"保存成功！"}, Modal(Sub() Click(task, "Button1_Click")))
+        Dim key = Registry.CurrentUser.OpenSubKey("MCU_Task")
+        Assert.Equal({"1", "30"}, {key.GetValue("RUN"), key.GetValue("SJJG")})
+        Assert.Equal(New DateTime(2026, 1, 1, 8, 0, 0), CDate(key.GetValue("KSSJ")))
+        Assert.Equal(New DateTime(2026, 1, 2, 8, 0, 0), CDate(key.GetValue("JSSJ")))
+        Assert.True(Main.Task_run)
+        Assert.Equal(30, Main.Task_MM)
+        Assert.Equal(New DateTime(2026, 1, 2, 8, 0, 0), Main.Task_Etime)
+    End Sub
 End Class
