@@ -1,6 +1,3 @@
-Public Class Data_DS_CYJG
-    Inherits Form
-End Class
 Public Class Data_Serch
     Inherits Form
 End Class

@@ -51,4 +51,22 @@ Public Class CommandTests
         s.Send("MCU32 00001 Ver=1.2")
         Assert.True(WaitFor(Function() screen.TextBox2.Text = "MCU32 00001 Ver=1.2"), screen.TextBox2.Text)
     End Sub
+
+    <Fact>
+    Public Sub SamplingTaskStartsWithTypedIntervalsAndEndsWithRegularOnes()
+        Dim s = Online("00001", "13800000004")
+        Dim screen = MCU.My.MyProject.Forms.Data_DS_CYJG
+        Click(screen, "Data_DS_CYJG_Load")
+        screen.TextBox1.Text = "00:10:00"
+        screen.TextBox2.Text = "01:00"
+        Assert.Equal({"保存成功！"}, Modal(Sub() Click(screen, "Button1_Click")))
+        screen.TextBox1.Text = "00:00:30"
+        screen.TextBox2.Text = "00:05"
+        Click(screen, "Button2_Click")
+        Assert.True(WaitFor(Function() s.Received.Contains("MCU32 00001 WrSmpInt 000030" & vbCrLf) And s.Received.Contains("MCU32 00001 WrRpt 0005" & vbCrLf)))
+        Assert.Equal({"1", "30"}, Rows("select rw, zq from s_mcu_rw where mcu_no='00001'").Rows(0).ItemArray.Select(Function(v) CStr(v)))
+        Click(screen, "Button3_Click")
+        Assert.True(WaitFor(Function() s.Received.Contains("MCU32 00001 WrSmpInt 001000" & vbCrLf) And s.Received.Contains("MCU32 00001 WrRpt 0100" & vbCrLf)))
+        Assert.Equal(0, Rows("select * from s_mcu_rw").Rows.Count)
+    End Sub
 End Class
