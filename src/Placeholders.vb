@@ -1,6 +1,3 @@
-Public Class Data_Serch
-    Inherits Form
-End Class
 Public Class S_SJZD
     Inherits Form
 End Class
