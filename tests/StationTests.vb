@@ -20,4 +20,25 @@ Public Class StationTests
         Assert.Equal("13800000001", myMCU(1).Pnum)
         Assert.Equal("不在线", myMCU(1).Net_state)
     End Sub
+
+    <Fact>
+    Public Sub DictionaryAddsChangesAndDeletesAStationsNameAndPhone()
+        Sensor("00001", "1", "1", "M-ZXN", 0, 100)
+        Start()
+        Dim dictionary = MCU.My.MyProject.Forms.S_SJZD
+        Click(dictionary, "S_SJZD_Load")
+        dictionary.MCU_NO.Text = "00001"
+        dictionary.MCU_Name.Text = "一号站"
+        dictionary.Pnum.Text = "13800000005"
+        Assert.Equal({"添加成功"}, Modal(Sub() Click(dictionary, "Button2_Click")))
+        dictionary.Pnum.Text = "13800000006"
+        Assert.Equal({"修改成功！"}, Modal(Sub() Click(dictionary, "Button3_Click")))
+        Assert.Equal({"00001", "一号站", "13800000006"}, Rows("select * from s_mcu_name").Rows(0).ItemArray)
+        Main.InitStation()
+        Dim s = Connect()
+        s.Send("HB 13800000006")
+        Assert.True(WaitFor(Function() myMCU(1).Net_state = "在线"))
+        Assert.Equal({"删除成功！"}, Modal(Sub() Click(dictionary, "Button4_Click")))
+        Assert.Equal(0, Rows("select * from s_mcu_name").Rows.Count)
+    End Sub
 End Class
