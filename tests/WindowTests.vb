@@ -53,4 +53,13 @@ Public Class WindowTests
         own.Join()
         Assert.Equal(New List(Of FormWindowState) From {FormWindowState.Maximized, FormWindowState.Normal, FormWindowState.Minimized}, states)
     End Sub
+
+    <Fact>
+    Public Sub AboutBoxShowsTheAssemblysProductAndVersion()
+        Start()
+        Dim texts As New List(Of String)
+        Modal(Sub() Click(Main, "关于ToolStripMenuItem_Click"), Sub(f) texts.AddRange({f.Text, CType(f, AboutBox1).LabelProductName.Text, CType(f, AboutBox1).LabelVersion.Text}))
+        Dim name = GetType(Form1).Assembly.GetName()
+        Assert.Equal({"关于 MCU", "MCU", "版本 " & name.Version.ToString()}, texts)
+    End Sub
 End Class
