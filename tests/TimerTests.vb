@@ -9,8 +9,9 @@ Public Class TimerTests
         Assert.True(WaitFor(Function() Minute(Now) <> 0 And Second(Now) < 55, 70))
         GetType(Form1).GetField("intval", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(Main, -1)
         Main.ToolStripStatusLabel4.Text = ""
+        Dim shown = String.Format("{0:yyyy-MM-dd HH:mm}", Now)
         Call_("Timer1_Tick", Main.Timer1, EventArgs.Empty)
-        Assert.Equal(String.Format("{0:yyyy-MM-dd HH:mm}", Now), Main.ToolStripStatusLabel4.Text)
+        Assert.Equal(shown, Main.ToolStripStatusLabel4.Text)
     End Sub
 
     Private Function Online() As Station
