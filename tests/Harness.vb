@@ -176,8 +176,10 @@ Public MustInherit Class Harness
             s.Dispose()
         Next
         If Main IsNot Nothing Then
-            If Main.myServer IsNot Nothing Then Main.myServer.Close()
-            Main.myServer?.CloseAllClient()
+            If Main.myServer IsNot Nothing Then
+                Main.myServer.CloseAllClient()
+                Main.myServer.Close()
+            End If
             Main.CONN.Close()
             Main.RCONN.Close()
         End If
