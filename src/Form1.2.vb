@@ -384,15 +384,14 @@ Partial Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' Stations are matched by IP only. Every station that last reported from this IP goes offline,
-    ''' whatever its port.
+    ''' The station that last reported from this IP and port goes offline.
     ''' </summary>
     Public Sub ClientClose(ByVal IP As String, ByVal Port As String) Handles myServer.ClientClose
         Try
             Dim I As Integer
             Dim O_CONN As OleDbCommand
             For I = 1 To UBound(myMCU, 1) * 1
-                If myMCU(I).Net_IP = IP Then
+                If myMCU(I).Net_IP = IP And myMCU(I).Net_Port = Port Then
                     myMCU(I).M_Time = Now
                     myMCU(I).Net_state = "不在线"
                     myMCU(I).Net_IP = ""

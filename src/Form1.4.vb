@@ -201,10 +201,6 @@ Partial Public Class Form1
                                         Invoke(t2)
 
                                     End If
-                                End If
-                                ' This row is written whenever the ZXN header is present, even if
-                                ' this channel's fields were missing. The fields then keep their
-                                ' earlier values.
                                 Dim cmdData As New OleDbCommand
                                 cmdData.CommandText = "insert into s_data ([MCU_NO],[MCU_MK],[MCU_DH],[D_Time],[D_WD],[D_Value],[D_YX],[D_D],[D_DW])values(?,?,?,?,?,?,?,?,?)"
                                 cmdData.Parameters.AddWithValue("@MCU_NO", If(MCU_SEN(a).MCU_NO, ""))
@@ -226,6 +222,7 @@ Partial Public Class Form1
                                 ' The grid is reloaded after every stored row, so a message with
                                 ' several sensors reloads it several times.
                                 Invoke(New EventHandler(AddressOf InitGrid))
+                                End If
                             End If
                         ElseIf MCU_SEN(a).MCU_Index.Substring(MCU_SEN(a).MCU_Index.Length - 3, 3) = "CXN" Then
                             Mtr = ""
@@ -235,7 +232,7 @@ Partial Public Class Form1
                                     Mtr = Mtr + Mid(Mystr, i, 1)
                                     If InStr(Mtr, "Dig8=") > 0 And Mid(Mystr, i, 1) = " " Then Exit For
                                 Next
-                                ' Unlike ZXN, a CXN row is stored only when this channel's Dig
+                                ' As for ZXN, a CXN row is stored only when this channel's Dig
                                 ' field is found.
                                 If InStr(Mtr, "Dig" + MCU_SEN(a).MCU_DH + "=") > 0 Then
                                     Dim T As String = ""

@@ -236,9 +236,12 @@ Partial Public Class Form1
 
     Private Sub 重启服务ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 重启服务ToolStripMenuItem.Click
         Try
-            myServer.CloseAllClient()
-            myServer.Close()
+            ' The old server's clients close after myServer is the new one: their ClientClose comes here.
+            Dim OldServer As TCPServer = myServer
             myServer = New TCPServer(GPRS_Port, UBound(MCU_SEN, 1), 4096, 1444)
+            AddHandler OldServer.ClientClose, AddressOf ClientClose
+            OldServer.CloseAllClient()
+            OldServer.Close()
             myServer.StartServer()
             ToolStripStatusLabel3.Text = " GPRS通信端口" & GPRS_Port & " 服务已打开"
             log.Info(" GPRS通信端口" & GPRS_Port & " 服务已打开")

@@ -27,10 +27,11 @@ Public Class GprsTests
     <Fact>
     Public Sub SensorFrameStoresComputedValueAndAlarm()
         Sensor("00001", "1", "1", "M-ZXN", 0, 50, "cgq_a=0.5,cgq_k1=1000,cgq_k5=1,cgq_b=0.1,cgq_t0=20,cgq_k2=0")
+        Sensor("00001", "1", "2", "M-ZXN", 0, 50)
         Start()
         Connect().Send("Sn=00001 T=23.5 Supply=12.6  2024-01-05 10:20 M1ZXN M1=1200 T1=25.0 T8=0 XX")
-        Assert.True(WaitFor(Function() Rows("select * from s_data").Rows.Count = 1))
-        Dim row = Rows("select d_d, d_yx, d_time from s_data").Rows(0)
+        Assert.True(WaitFor(Function() Rows("select * from s_bw").Rows.Count = 1))
+        Dim row = Rows("select d_d, d_yx, d_time from s_data").Rows.Cast(Of DataRow).Single()
         Assert.Equal(100.5, row("d_d"))
         Assert.Equal("大于最大值", row("d_yx"))
         Assert.Equal(New DateTime(2024, 1, 5, 10, 20, 0), row("d_time"))
@@ -84,15 +85,18 @@ Public Class GprsTests
     <Fact>
     Public Sub HeartbeatMarksStationOnlineAndDisconnectOffline()
         SensorZX()
-        Sql("insert into s_mcu_name values('0000000001','一号站','13800000001')")
+        Sensor("0000000002", "ZX", "1", "R-ZX", 0, 500)
+        Sql("insert into s_mcu_name values('0000000001','一号站','13800000001'),('0000000002','二号站','13800000002')")
         Start()
         Dim s = Connect()
         s.Send("HB 13800000001")
-        Assert.True(WaitFor(Function() Rows("select * from mcu_sta").Rows.Count = 1))
+        Connect().Send("HB 13800000002")
+        Assert.True(WaitFor(Function() Rows("select * from mcu_sta").Rows.Count = 2))
         Assert.Equal("在线", myMCU(1).Net_state)
         s.Dispose()
         Assert.True(WaitFor(Function() myMCU(1).Net_state = "不在线"))
-        Assert.True(WaitFor(Function() Rows("select line from mcu_sta").Rows.Cast(Of DataRow).Select(Function(r) r(0)).SequenceEqual({"不在线"})))
+        Assert.True(WaitFor(Function() Rows("select line from mcu_sta order by mcu_no").Rows.Cast(Of DataRow).Select(Function(r) r(0)).SequenceEqual({"不在线", "在线"})))
+        Assert.Equal("在线", myMCU(2).Net_state)
     End Sub
 
     <Fact>

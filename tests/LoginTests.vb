@@ -66,10 +66,13 @@ Public Class LoginTests
     <Fact>
     Public Sub RestartedServiceTakesStationsAgain()
         Sensor("00001", "1", "1", "M-ZXN", 0, 100)
+        Sql("insert into s_mcu_name values('00001','一号站','13800000001')")
         Start()
-        Dim before = Connect()
+        Connect().Send("HB 13800000001")
+        Assert.True(WaitFor(Function() myMCU(1).Net_state = "在线"))
         Click(Main, "重启服务ToolStripMenuItem_Click")
         Assert.Contains("服务已打开", Main.ToolStripStatusLabel3.Text)
+        Assert.True(WaitFor(Function() myMCU(1).Net_state = "不在线" And Rows("select line from mcu_sta").Rows(0)(0) = "不在线"))
         Connect().Send("Sn=00001 AccRain=12.5mm")
         Assert.True(WaitFor(Function() Rows("select * from s_rain").Rows.Count = 1))
     End Sub
