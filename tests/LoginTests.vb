@@ -72,7 +72,7 @@ Public Class LoginTests
         Assert.True(WaitFor(Function() myMCU(1).Net_state = "在线"))
         Click(Main, "重启服务ToolStripMenuItem_Click")
         Assert.Contains("服务已打开", Main.ToolStripStatusLabel3.Text)
-        Assert.True(WaitFor(Function() myMCU(1).Net_state = "不在线" And Rows("select line from mcu_sta").Rows(0)(0) = "不在线"))
+        Assert.True(WaitFor(Function() myMCU(1).Net_state = "不在线" And Rows("select * from mcu_sta where line='不在线'").Rows.Count = 1))
         Connect().Send("Sn=00001 AccRain=12.5mm")
         Assert.True(WaitFor(Function() Rows("select * from s_rain").Rows.Count = 1))
     End Sub
