@@ -51,6 +51,7 @@ Public Class Data_DS_CYJG
 
     Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
         Try
+            Dim ZQ As Integer = CInt(TimeSpan.Parse(TextBox1.Text.Trim).TotalSeconds)
             Dim CM As New OleDbCommand
             CM.CommandText = "delete from s_mcu_rw where mcu_no=?"
             CM.Parameters.AddWithValue("@mcu_no", ComboBox1.Text)
@@ -62,7 +63,7 @@ Public Class Data_DS_CYJG
             CM.Parameters.AddWithValue("@mcu_no", ComboBox1.Text)
             CM.Parameters.AddWithValue("@statime", DateTimePicker1.Value)
             CM.Parameters.AddWithValue("@endtime", DateTimePicker2.Value)
-            CM.Parameters.AddWithValue("@zq", CInt(TimeSpan.Parse(TextBox1.Text.Trim).TotalSeconds))
+            CM.Parameters.AddWithValue("@zq", ZQ)
             CM.Connection = Form1.CONN
             CM.ExecuteNonQuery()
             CM.Dispose()

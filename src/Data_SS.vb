@@ -5,7 +5,7 @@
 ''' </summary>
 Public Class Data_SS
     Dim i As Integer
-    Public RepStr As String
+    Public RepStr As String = ""
     Dim Count As Integer
     Dim NO As String
 
@@ -34,6 +34,7 @@ Public Class Data_SS
         ComboBox1.Enabled = False
         CheckBox1.Enabled = False
         TextBox1.Text = ""
+        RepStr = ""
         Dim flage As Boolean = False
         If CheckBox1.Checked Then
             For i = 1 To UBound(myMCU)
@@ -180,6 +181,7 @@ Public Class Data_SS
         ComboBox1.Enabled = False
         CheckBox1.Enabled = False
         TextBox1.Text = ""
+        RepStr = ""
         If CheckBox1.Checked Then
             For i = 1 To UBound(myMCU)
                 If myMCU(i).MCU_NO.Length = 10 Then '向所有RTU发送命令

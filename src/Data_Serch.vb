@@ -33,8 +33,9 @@ Public Class Data_Serch
             da.SelectCommand.Parameters.AddWithValue("@mcu_no", S.MCU_NO)
             da.SelectCommand.Parameters.AddWithValue("@mcu_mk", S.MCU_MK)
             da.SelectCommand.Parameters.AddWithValue("@mcu_dh", S.MCU_DH)
-            da.SelectCommand.Parameters.AddWithValue("@start", DateTimePicker1.Value)
-            da.SelectCommand.Parameters.AddWithValue("@end", DateTimePicker2.Value)
+            ' The minutes that the pickers show, as Data_Rain queries.
+            da.SelectCommand.Parameters.AddWithValue("@start", String.Format("{0:yyyy-MM-dd HH:mm}", DateTimePicker1.Value))
+            da.SelectCommand.Parameters.AddWithValue("@end", String.Format("{0:yyyy-MM-dd HH:mm}", DateTimePicker2.Value))
             Dim ds As DataSet = New DataSet()
             da.Fill(ds, "Table")
             DataGridView1.DataSource = ds.Tables(0)

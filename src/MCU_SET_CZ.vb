@@ -20,12 +20,15 @@ Public Class MCU_SET_CZ
         End Try
     End Sub
 
-    ''' <summary>Sends an RTU command with the flag that routes its answer to this screen.</summary>
-    Private Sub SendRTU(command As Action)
+    ''' <summary>
+    ''' Sends an RTU command. Only the commands whose answers RTU_check shows here, sent to an online
+    ''' station, set the flag that routes the answer to this screen; RTU_Data stores the others' once.
+    ''' </summary>
+    Private Sub SendRTU(command As Action, Optional shown As Boolean = True)
         Try
             DataStr = ""
             TextBox2.Text = ""
-            Form1.checkRTU_str = True
+            Form1.checkRTU_str = shown AndAlso myMCU.Any(Function(m) m.MCU_NO = ComboBox1.Text And m.Net_state = "在线")
             command()
         Catch ex As Exception
             log.Error(ex.ToString)
@@ -51,12 +54,12 @@ Public Class MCU_SET_CZ
     Private Sub Button5_Click(sender As Object, e As EventArgs) Handles Button5.Click
         ' The parameter holds the period, the interval and the point, separated by spaces.
         Dim P() As String = TextBox1.Text.Trim.Split(" "c)
-        SendRTU(Sub() Form1.Read_SD_Data(ComboBox1.Text, P(0), P(1), P(2)))
+        SendRTU(Sub() Form1.Read_SD_Data(ComboBox1.Text, P(0), P(1), P(2)), False)
     End Sub
 
     Private Sub Button6_Click(sender As Object, e As EventArgs) Handles Button6.Click
         ' Test_Data takes the station's place in myMCU, which the list follows from index 1.
-        SendRTU(Sub() Form1.Test_Data(ComboBox1.SelectedIndex + 1))
+        SendRTU(Sub() Form1.Test_Data(ComboBox1.SelectedIndex + 1), False)
     End Sub
 
     Private Sub Button7_Click(sender As Object, e As EventArgs) Handles Button7.Click

@@ -18,6 +18,7 @@ Public Class CommandTests
 
     <Fact>
     Public Sub EachCommandSendsItsFrameAndTheClockAnswerShows()
+        Sensor("0000000002", "ZX", "1", "R-ZX", 0, 500)
         Dim s = Online("0000000001", "13800000001")
         Dim screen = MCU.My.MyProject.Forms.MCU_SET_CZ
         Click(screen, "MCU_SET_CZ_Load")
@@ -35,6 +36,15 @@ Public Class CommandTests
             codes.Add(frame.Substring(frame.IndexOf("0451") + 4, 2))
         Next
         Assert.Equal({"43", "42", "51", "4A", "38", "30"}, codes)
+        ' The test data's answer, and a report after a command to an offline station, are stored once.
+        s.Send(Hydrology(GprsTests.Frame30))
+        Assert.True(WaitFor(Function() Rows("select * from s_bw").Rows.Count = 1))
+        screen.ComboBox1.Text = "0000000002"
+        Click(screen, "Button1_Click")
+        s.Send(Hydrology(GprsTests.Frame30))
+        Assert.True(WaitFor(Function() Rows("select * from s_bw").Rows.Count = 2))
+        Assert.Equal(2, Rows("select * from s_data").Rows.Count)
+        screen.ComboBox1.Text = "0000000001"
         Click(screen, "Button3_Click")
         s.Send(Hydrology("0100000000010451518010" & ChrW(2) & "0000241215103000ST 0000000001 "))
         Assert.True(WaitFor(Function() screen.TextBox2.Text = CStr(New DateTime(2024, 12, 15, 10, 30, 0))))
@@ -65,6 +75,9 @@ Public Class CommandTests
         Click(screen, "Button2_Click")
         Assert.True(WaitFor(Function() s.Received.Contains("MCU32 00001 WrSmpInt 000030" & vbCrLf) And s.Received.Contains("MCU32 00001 WrRpt 0005" & vbCrLf)))
         Assert.Equal({"1", "30"}, Rows("select rw, zq from s_mcu_rw where mcu_no='00001'").Rows(0).ItemArray.Select(Function(v) CStr(v)))
+        screen.TextBox1.Text = "abc"
+        Assert.StartsWith("任务开始失败", Modal(Sub() Click(screen, "Button2_Click")).Single())
+        Assert.Equal(1, Rows("select * from s_mcu_rw").Rows.Count)
         Click(screen, "Button3_Click")
         Assert.True(WaitFor(Function() s.Received.Contains("MCU32 00001 WrSmpInt 001000" & vbCrLf) And s.Received.Contains("MCU32 00001 WrRpt 0100" & vbCrLf)))
         Assert.Equal(0, Rows("select * from s_mcu_rw").Rows.Count)

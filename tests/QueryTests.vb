@@ -16,7 +16,7 @@ Public Class QueryTests
         Click(query, "Data_Serch_Load")
         Dim h = query.TreeView1.Handle
         query.TreeView1.SelectedNode = query.TreeView1.Nodes(0).Nodes(0)
-        query.DateTimePicker1.Value = New DateTime(2024, 1, 5)
+        query.DateTimePicker1.Value = New DateTime(2024, 1, 5, 10, 0, 30)
         query.DateTimePicker2.Value = New DateTime(2024, 1, 6)
         Click(query, "Button1_Click")
         Dim grid = query.DataGridView1

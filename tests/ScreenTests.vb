@@ -85,8 +85,12 @@ Public Class ScreenTests
         collect.ComboBox1.Text = "00001"
         Click(collect, "Button3_Click")
         Assert.True(WaitFor(Function() s(1).Received.EndsWith("MCU32 00001 Read" & vbCrLf)))
+        Main.WaitT(3)
         s(1).Send("Sn=00001 AccRain=1.0mm")
         Assert.True(WaitFor(Function() collect.TextBox1.Text.Contains("已接收编号：00001的数据！")))
+        ' A second read waits for its own reply.
+        Click(collect, "Button3_Click")
+        Assert.False(WaitFor(Function() collect.TextBox1.Text.Contains("已接收"), 3))
         collect.Timer1.Enabled = False
     End Sub
 
