@@ -32,6 +32,7 @@ Partial Class AboutBox1
         '
         'LabelProductName
         '
+        Me.LabelProductName.AutoSize = True
         Me.LabelProductName.Location = New System.Drawing.Point(12, 12)
         Me.LabelProductName.Name = "LabelProductName"
         Me.LabelProductName.Size = New System.Drawing.Size(370, 17)
@@ -41,6 +42,7 @@ Partial Class AboutBox1
         '
         'LabelVersion
         '
+        Me.LabelVersion.AutoSize = True
         Me.LabelVersion.Location = New System.Drawing.Point(12, 39)
         Me.LabelVersion.Name = "LabelVersion"
         Me.LabelVersion.Size = New System.Drawing.Size(370, 17)
@@ -50,6 +52,7 @@ Partial Class AboutBox1
         '
         'LabelCopyright
         '
+        Me.LabelCopyright.AutoSize = True
         Me.LabelCopyright.Location = New System.Drawing.Point(12, 66)
         Me.LabelCopyright.Name = "LabelCopyright"
         Me.LabelCopyright.Size = New System.Drawing.Size(370, 17)
@@ -59,6 +62,7 @@ Partial Class AboutBox1
         '
         'LabelCompanyName
         '
+        Me.LabelCompanyName.AutoSize = True
         Me.LabelCompanyName.Location = New System.Drawing.Point(12, 93)
         Me.LabelCompanyName.Name = "LabelCompanyName"
         Me.LabelCompanyName.Size = New System.Drawing.Size(370, 17)

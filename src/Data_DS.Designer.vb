@@ -44,6 +44,7 @@ Partial Class Data_DS
         '
         'Label1
         '
+        Me.Label1.AutoSize = True
         Me.Label1.Location = New System.Drawing.Point(12, 45)
         Me.Label1.Name = "Label1"
         Me.Label1.Size = New System.Drawing.Size(77, 12)
@@ -61,6 +62,7 @@ Partial Class Data_DS
         '
         'Label2
         '
+        Me.Label2.AutoSize = True
         Me.Label2.Location = New System.Drawing.Point(12, 72)
         Me.Label2.Name = "Label2"
         Me.Label2.Size = New System.Drawing.Size(77, 12)
@@ -78,6 +80,7 @@ Partial Class Data_DS
         '
         'Label3
         '
+        Me.Label3.AutoSize = True
         Me.Label3.Location = New System.Drawing.Point(12, 99)
         Me.Label3.Name = "Label3"
         Me.Label3.Size = New System.Drawing.Size(77, 12)

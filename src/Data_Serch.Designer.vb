@@ -41,6 +41,7 @@ Partial Class Data_Serch
         '
         'Label1
         '
+        Me.Label1.AutoSize = True
         Me.Label1.Location = New System.Drawing.Point(262, 18)
         Me.Label1.Name = "Label1"
         Me.Label1.Size = New System.Drawing.Size(77, 12)
@@ -58,6 +59,7 @@ Partial Class Data_Serch
         '
         'Label2
         '
+        Me.Label2.AutoSize = True
         Me.Label2.Location = New System.Drawing.Point(500, 18)
         Me.Label2.Name = "Label2"
         Me.Label2.Size = New System.Drawing.Size(77, 12)

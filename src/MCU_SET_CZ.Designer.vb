@@ -42,6 +42,7 @@ Partial Class MCU_SET_CZ
         '
         'Label1
         '
+        Me.Label1.AutoSize = True
         Me.Label1.Location = New System.Drawing.Point(12, 18)
         Me.Label1.Name = "Label1"
         Me.Label1.Size = New System.Drawing.Size(77, 12)
@@ -57,6 +58,7 @@ Partial Class MCU_SET_CZ
         '
         'Label2
         '
+        Me.Label2.AutoSize = True
         Me.Label2.Location = New System.Drawing.Point(12, 45)
         Me.Label2.Name = "Label2"
         Me.Label2.Size = New System.Drawing.Size(77, 12)
@@ -144,6 +146,7 @@ Partial Class MCU_SET_CZ
         '
         'Label3
         '
+        Me.Label3.AutoSize = True
         Me.Label3.Location = New System.Drawing.Point(12, 163)
         Me.Label3.Name = "Label3"
         Me.Label3.Size = New System.Drawing.Size(77, 12)

@@ -80,6 +80,7 @@ Partial Class MCU_SET_P
         '
         'Label1
         '
+        Me.Label1.AutoSize = True
         Me.Label1.Location = New System.Drawing.Point(10, 25)
         Me.Label1.Name = "Label1"
         Me.Label1.Size = New System.Drawing.Size(77, 12)
@@ -95,6 +96,7 @@ Partial Class MCU_SET_P
         '
         'Label2
         '
+        Me.Label2.AutoSize = True
         Me.Label2.Location = New System.Drawing.Point(10, 52)
         Me.Label2.Name = "Label2"
         Me.Label2.Size = New System.Drawing.Size(77, 12)
@@ -110,6 +112,7 @@ Partial Class MCU_SET_P
         '
         'Label3
         '
+        Me.Label3.AutoSize = True
         Me.Label3.Location = New System.Drawing.Point(10, 79)
         Me.Label3.Name = "Label3"
         Me.Label3.Size = New System.Drawing.Size(77, 12)
@@ -125,6 +128,7 @@ Partial Class MCU_SET_P
         '
         'Label4
         '
+        Me.Label4.AutoSize = True
         Me.Label4.Location = New System.Drawing.Point(10, 106)
         Me.Label4.Name = "Label4"
         Me.Label4.Size = New System.Drawing.Size(77, 12)
@@ -167,6 +171,7 @@ Partial Class MCU_SET_P
         '
         'Label5
         '
+        Me.Label5.AutoSize = True
         Me.Label5.Location = New System.Drawing.Point(10, 47)
         Me.Label5.Name = "Label5"
         Me.Label5.Size = New System.Drawing.Size(77, 12)
@@ -182,6 +187,7 @@ Partial Class MCU_SET_P
         '
         'Label6
         '
+        Me.Label6.AutoSize = True
         Me.Label6.Location = New System.Drawing.Point(10, 74)
         Me.Label6.Name = "Label6"
         Me.Label6.Size = New System.Drawing.Size(77, 12)
@@ -197,6 +203,7 @@ Partial Class MCU_SET_P
         '
         'Label7
         '
+        Me.Label7.AutoSize = True
         Me.Label7.Location = New System.Drawing.Point(10, 101)
         Me.Label7.Name = "Label7"
         Me.Label7.Size = New System.Drawing.Size(77, 12)
@@ -212,6 +219,7 @@ Partial Class MCU_SET_P
         '
         'Label8
         '
+        Me.Label8.AutoSize = True
         Me.Label8.Location = New System.Drawing.Point(10, 128)
         Me.Label8.Name = "Label8"
         Me.Label8.Size = New System.Drawing.Size(77, 12)
@@ -238,6 +246,7 @@ Partial Class MCU_SET_P
         '
         'Label9
         '
+        Me.Label9.AutoSize = True
         Me.Label9.Location = New System.Drawing.Point(10, 23)
         Me.Label9.Name = "Label9"
         Me.Label9.Size = New System.Drawing.Size(77, 12)
@@ -279,6 +288,7 @@ Partial Class MCU_SET_P
         '
         'Label10
         '
+        Me.Label10.AutoSize = True
         Me.Label10.Location = New System.Drawing.Point(10, 47)
         Me.Label10.Name = "Label10"
         Me.Label10.Size = New System.Drawing.Size(77, 12)
@@ -294,6 +304,7 @@ Partial Class MCU_SET_P
         '
         'Label11
         '
+        Me.Label11.AutoSize = True
         Me.Label11.Location = New System.Drawing.Point(10, 74)
         Me.Label11.Name = "Label11"
         Me.Label11.Size = New System.Drawing.Size(77, 12)
@@ -309,6 +320,7 @@ Partial Class MCU_SET_P
         '
         'Label12
         '
+        Me.Label12.AutoSize = True
         Me.Label12.Location = New System.Drawing.Point(10, 101)
         Me.Label12.Name = "Label12"
         Me.Label12.Size = New System.Drawing.Size(77, 12)
@@ -324,6 +336,7 @@ Partial Class MCU_SET_P
         '
         'Label13
         '
+        Me.Label13.AutoSize = True
         Me.Label13.Location = New System.Drawing.Point(10, 128)
         Me.Label13.Name = "Label13"
         Me.Label13.Size = New System.Drawing.Size(77, 12)

@@ -1,7 +1,7 @@
 ' Stand-in for System.Windows.Forms.DataVisualization.Charting, whose Mono build throws
 ' NotImplementedException (Chart.BeginInit, DataPointCollection.AddXY, Chart.SaveImage). A plain
-' chart that holds what Form1 gives it and draws each series as a line; only the members that
-' Form1 calls are here.
+' chart that holds what Form1 gives it, draws each series as a line and redraws when what it holds
+' changes; only the members that Form1 calls are here.
 Imports System.Drawing
 Imports System.Drawing.Imaging
 
@@ -50,8 +50,24 @@ Namespace Global.System.Windows.Forms.DataVisualization.Charting
         Public Property Name As String
     End Class
 
+    ''' <summary>A collection that tells its chart when what it holds changes, so that the chart redraws.</summary>
+    Public Class ChartCollection(Of T)
+        Inherits Global.System.Collections.ObjectModel.Collection(Of T)
+        Friend Changed As Action
+
+        Protected Overrides Sub InsertItem(index As Integer, item As T)
+            MyBase.InsertItem(index, item)
+            Changed?.Invoke()
+        End Sub
+
+        Protected Overrides Sub ClearItems()
+            MyBase.ClearItems()
+            Changed?.Invoke()
+        End Sub
+    End Class
+
     Public Class DataPointCollection
-        Inherits Global.System.Collections.ObjectModel.Collection(Of DataPoint)
+        Inherits ChartCollection(Of DataPoint)
 
         Public Function AddXY(xValue As Object, yValue As Object) As Integer
             Dim x As Double = If(TypeOf xValue Is Date, CDate(xValue).ToOADate(), CDbl(xValue))
@@ -79,7 +95,12 @@ Namespace Global.System.Windows.Forms.DataVisualization.Charting
     End Class
 
     Public Class SeriesCollection
-        Inherits Global.System.Collections.ObjectModel.Collection(Of Series)
+        Inherits ChartCollection(Of Series)
+
+        Protected Overrides Sub InsertItem(index As Integer, item As Series)
+            item.Points.Changed = Changed
+            MyBase.InsertItem(index, item)
+        End Sub
 
         Default Public Overloads ReadOnly Property Item(name As String) As Series
             Get
@@ -89,7 +110,7 @@ Namespace Global.System.Windows.Forms.DataVisualization.Charting
     End Class
 
     Public Class TitleCollection
-        Inherits Global.System.Collections.ObjectModel.Collection(Of String)
+        Inherits ChartCollection(Of String)
     End Class
 
     Public Class Chart
@@ -100,6 +121,11 @@ Namespace Global.System.Windows.Forms.DataVisualization.Charting
         Public ReadOnly Property Series As New SeriesCollection()
         Public ReadOnly Property Titles As New TitleCollection()
         Public ReadOnly Property Legends As New Global.System.Collections.ObjectModel.Collection(Of Legend)()
+
+        Public Sub New()
+            Series.Changed = AddressOf Invalidate
+            Titles.Changed = AddressOf Invalidate
+        End Sub
 
         Public Sub BeginInit() Implements Global.System.ComponentModel.ISupportInitialize.BeginInit
         End Sub

@@ -1,3 +1,4 @@
+Imports System.Drawing
 Imports MCU
 
 ''' <summary>The main window: the sensor tree, the grid and chart, the message list, the title bar.</summary>
@@ -16,9 +17,22 @@ Public Class WindowTests
         Call_("TreeView1_AfterSelect", Main.TreeView1, New TreeViewEventArgs(sensor1))
         Assert.Equal(2, Main.DataGridView1.Rows.Count)
         Assert.Equal("00001", Main.DataGridView1.Rows(0).Cells("MCU编号").Value)
+        Assert.True(Main.ListView1.Columns(2).Width > Main.ListView1.Columns(1).Width, "报文 " & Main.ListView1.Columns(2).Width)
+        ' On screen as the operator sees it: the curve tab, then the sensor; its curve is drawn there.
+        RemoveHandler Main.Load, DirectCast([Delegate].CreateDelegate(GetType(EventHandler), Main, "Form1_Load"), EventHandler)
+        Main.Show()
         Main.TabControl1.SelectedTab = Main.TabPage2
+        Main.WaitT(1)
         Call_("TreeView1_AfterSelect", Main.TreeView1, New TreeViewEventArgs(sensor1))
+        Main.WaitT(1)
         Assert.Equal({2.0, 1.0}, Main.Chart1.Series("D").Points.Select(Function(p) p.YValues(0)))
+        Dim area = Rectangle.Intersect(Main.Chart1.RectangleToScreen(Main.Chart1.ClientRectangle), Main.Bounds)
+        Using shot As New Bitmap(area.Width, area.Height), g = Graphics.FromImage(shot)
+            g.CopyFromScreen(area.Location, Point.Empty, area.Size)
+            Dim curve = Enumerable.Range(0, area.Width).Count(Function(x) Enumerable.Range(0, area.Height).Any(Function(y) shot.GetPixel(x, y).ToArgb() = Color.Blue.ToArgb()))
+            Assert.True(curve > area.Width \ 2, curve & " of " & area.Width)
+        End Using
+        Main.Hide()
         Main.TabControl1.SelectedTab = Main.TabPage1
         Call_("TreeView1_AfterSelect", Main.TreeView1, New TreeViewEventArgs(Main.TreeView1.Nodes(0)))
         Assert.Equal(3, Main.DataGridView1.Rows.Count)
