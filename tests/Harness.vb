@@ -72,6 +72,9 @@ Public MustInherit Class Harness
         Main.InitStation()
         Call_("InitTree")
         Call_("InitGrid")
+        ' Load runs once a form, but this thread's form may have been started by an earlier test:
+        ' InitBW adds its columns again, and a header tens of thousands of pixels wide fails to paint.
+        Main.ListView1.Columns.Clear()
         Main.InitBW()
         Main.myServer = New MCU.TCPServer(Port, UBound(MCU.Module1.MCU_SEN, 1), 4096, 1444)
         Main.myServer.StartServer()

@@ -20,7 +20,7 @@ Public Class TimerTests
         Start()
         Dim s = Connect()
         s.Send("HB 13800000003")
-        Assert.True(WaitFor(Function() myMCU(1).Net_state = "在线"))
+        Assert.True(WaitFor(Function() myMCU(1).Net_state = "在线" And s.Received = "$"))
         Return s
     End Function
 
