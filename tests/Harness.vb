@@ -83,6 +83,11 @@ Public MustInherit Class Harness
         Return Main
     End Function
 
+    ''' <summary>Takes Form1_Load off the form, so that showing it never runs the licence check.</summary>
+    Protected Sub WithoutLoad()
+        RemoveHandler Main.Load, DirectCast([Delegate].CreateDelegate(GetType(EventHandler), Main, "Form1_Load"), EventHandler)
+    End Sub
+
     ''' <summary>A private method of Form1, as its own handlers call it.</summary>
     Protected Sub Call_(name As String, ParamArray args() As Object)
         GetType(MCU.Form1).GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Invoke(Main, args)

@@ -15,7 +15,7 @@ Public Class LoginTests
         Assert.Equal("", login.PasswordTextBox.Text)
         Assert.False(mUser.login)
         ' OK goes on to Form1.Show(); tests begin behind the licence check, so Form1_Load stays out.
-        RemoveHandler Main.Load, DirectCast([Delegate].CreateDelegate(GetType(EventHandler), Main, "Form1_Load"), EventHandler)
+        WithoutLoad()
         login.PasswordTextBox.Text = "888"
         Click(login, "OK_Click")
         Main.Hide()

@@ -19,7 +19,7 @@ Public Class WindowTests
         Assert.Equal("00001", Main.DataGridView1.Rows(0).Cells("MCU编号").Value)
         Assert.True(Main.ListView1.Columns(2).Width > Main.ListView1.Columns(1).Width, "报文 " & Main.ListView1.Columns(2).Width)
         ' On screen as the operator sees it: the curve tab, then the sensor; its curve is drawn there.
-        RemoveHandler Main.Load, DirectCast([Delegate].CreateDelegate(GetType(EventHandler), Main, "Form1_Load"), EventHandler)
+        WithoutLoad()
         Main.Show()
         Main.TabControl1.SelectedTab = Main.TabPage2
         Main.WaitT(1)
