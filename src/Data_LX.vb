@@ -68,18 +68,21 @@ Public Class Data_LX
     End Sub
 
     Private Sub SerialPort1_DataReceived(sender As Object, e As IO.Ports.SerialDataReceivedEventArgs) Handles SerialPort1.DataReceived
-        Form1.WaitT(1)
-        Dim X As Integer
-        ' With no bytes waiting, X is -1, so BBB becomes empty and nothing is read.
-        X = SerialPort1.BytesToRead - 1
-        ReDim BBB(X)
-        SerialPort1.Read(BBB, 0, X + 1)
-        Try
-            ' DataReceived runs on a worker thread, so the text box is updated through Invoke on
-            ' the UI thread.
-            Me.Invoke(New EventHandler(AddressOf EventReceiveData))
-        Catch ex As Exception
-        End Try
+        ' Events can overlap on pool threads; one at a time reads into BBB and shows it.
+        SyncLock SerialPort1
+            Form1.WaitT(1)
+            Dim X As Integer
+            ' With no bytes waiting, X is -1, so BBB becomes empty and nothing is read.
+            X = SerialPort1.BytesToRead - 1
+            ReDim BBB(X)
+            SerialPort1.Read(BBB, 0, X + 1)
+            Try
+                ' DataReceived runs on a worker thread, so the text box is updated through Invoke on
+                ' the UI thread.
+                Me.Invoke(New EventHandler(AddressOf EventReceiveData))
+            Catch ex As Exception
+            End Try
+        End SyncLock
     End Sub
     Private Sub EventReceiveData()
         On Error Resume Next

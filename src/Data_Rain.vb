@@ -42,7 +42,7 @@ Public Class Data_Rain
 
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
         ' The root node holds this text, so selecting it runs no query.
-        If TreeView1.SelectedNode.Text <> "MCU编号" Then
+        If TreeView1.SelectedNode IsNot Nothing AndAlso TreeView1.SelectedNode.Text <> "MCU编号" Then
             ' DateDiff "d" counts calendar-day boundaries, so Jan 1 to Feb 1 gives 31 and passes,
             ' while Feb 2 gives 32 and is rejected.
             If DateDiff("d", DateTimePicker6.Value, DateTimePicker5.Value) > 31 Then

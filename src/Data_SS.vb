@@ -60,12 +60,12 @@ Public Class Data_SS
                 End If
             Next
             ' Begin must go out before Read, and WaitT(30) matches the 30 seconds announced to the
-            ' user. If no Begin went out, the sub leaves here, so the ten-character units are not
-            ' read either.
+            ' user. If no Begin went out, the ten-character units are read at once, and with none
+            ' the sub leaves here.
             If flage Then
                 TextBox1.AppendText("等待30秒后，开始读数" & vbCrLf)
                 Form1.WaitT(30)
-            Else
+            ElseIf Not myMCU.Skip(1).Any(Function(m) m.MCU_NO.Length = 10) Then
                 ComboBox1.Enabled = True
                 CheckBox1.Enabled = True
                 Exit Sub
@@ -90,8 +90,8 @@ Public Class Data_SS
                     End If
                 End If
             Next
-            ' Count and NO are not reset here, so the timeout count carries on from its last
-            ' value.
+            ' NO is not reset here, so a timeout names the unit of the last single read.
+            Count = 0
             Timer1.Enabled = True
         Else
             For i = 1 To UBound(myMCU)
@@ -202,6 +202,7 @@ Public Class Data_SS
                     End If
                 End If
             Next
+            Count = 0
             Timer1.Enabled = True
         Else
             For i = 1 To UBound(myMCU)

@@ -48,7 +48,7 @@ Partial Public Class Form1
                 VALUE_Str = ""
                 ' idex + 2 is the first character right after "SJK", with no separator skipped.
                 ' The code is read up to the next space, which is kept and trimmed off afterwards.
-                For I = idex + 2 To Dstr.Length
+                For I = idex + 2 To Dstr.Length - 1
                     VALUE_Str = VALUE_Str & Dstr.Substring(I, 1)
                     If Dstr.Substring(I, 1) = " " Then
                         Exit For
@@ -65,10 +65,9 @@ Partial Public Class Form1
             If idex > 0 Then
                 VALUE_Str = ""
                 ' InStr is 1-based and Substring is 0-based, so adding the key length lands one
-                ' character past the key and skips the separator. The value must end in a space.
-                ' Without one, Substring runs past the end, the exception is caught below and no
-                ' row is written.
-                For I = idex + ("SJK" & Current_SJK).Length To Dstr.Length
+                ' character past the key and skips the separator. The value ends at a space or at
+                ' the end of the text.
+                For I = idex + ("SJK" & Current_SJK).Length To Dstr.Length - 1
                     VALUE_Str = VALUE_Str & Dstr.Substring(I, 1)
                     If Dstr.Substring(I, 1) = " " Then
                         Exit For
@@ -88,7 +87,7 @@ Partial Public Class Form1
             idex = InStr(Dstr, "XJK" & Current_SJK)
             If idex > 0 Then
                 VALUE_Str = ""
-                For I = idex + ("XJK" & Current_SJK).Length To Dstr.Length
+                For I = idex + ("XJK" & Current_SJK).Length To Dstr.Length - 1
                     VALUE_Str = VALUE_Str & Dstr.Substring(I, 1)
                     If Dstr.Substring(I, 1) = " " Then
                         Exit For
@@ -105,7 +104,7 @@ Partial Public Class Form1
             idex = InStr(Dstr, "GD" & Current_SJK)
             If idex > 0 Then
                 VALUE_Str = ""
-                For I = idex + ("GD" & Current_SJK).Length To Dstr.Length
+                For I = idex + ("GD" & Current_SJK).Length To Dstr.Length - 1
                     VALUE_Str = VALUE_Str & Dstr.Substring(I, 1)
                     If Dstr.Substring(I, 1) = " " Then
                         Exit For
@@ -122,7 +121,7 @@ Partial Public Class Form1
             idex = InStr(Dstr, "JD" & Current_SJK)
             If idex > 0 Then
                 VALUE_Str = ""
-                For I = idex + ("JD" & Current_SJK).Length To Dstr.Length
+                For I = idex + ("JD" & Current_SJK).Length To Dstr.Length - 1
                     VALUE_Str = VALUE_Str & Dstr.Substring(I, 1)
                     If Dstr.Substring(I, 1) = " " Then
                         Exit For
@@ -139,7 +138,7 @@ Partial Public Class Form1
             idex = InStr(Dstr, "GC" & Current_SJK)
             If idex > 0 Then
                 VALUE_Str = ""
-                For I = idex + ("GC" & Current_SJK).Length To Dstr.Length
+                For I = idex + ("GC" & Current_SJK).Length To Dstr.Length - 1
                     VALUE_Str = VALUE_Str & Dstr.Substring(I, 1)
                     If Dstr.Substring(I, 1) = " " Then
                         Exit For
@@ -156,7 +155,7 @@ Partial Public Class Form1
             idex = InStr(Dstr, "GCJZ")
             If idex > 0 Then
                 VALUE_Str = ""
-                For I = idex + 4 To Dstr.Length
+                For I = idex + 4 To Dstr.Length - 1
                     VALUE_Str = VALUE_Str & Dstr.Substring(I, 1)
                     If Dstr.Substring(I, 1) = " " Then
                         Exit For
@@ -174,7 +173,7 @@ Partial Public Class Form1
             idex = InStr(Dstr, "AI")
             If idex > 0 Then
                 VALUE_Str = ""
-                For I = idex + 2 To Dstr.Length
+                For I = idex + 2 To Dstr.Length - 1
                     VALUE_Str = VALUE_Str & Dstr.Substring(I, 1)
                     If Dstr.Substring(I, 1) = " " Then
                         Exit For
@@ -191,7 +190,7 @@ Partial Public Class Form1
             idex = InStr(Dstr, "VT")
             If idex > 0 Then
                 VALUE_Str = ""
-                For I = idex + 2 To Dstr.Length
+                For I = idex + 2 To Dstr.Length - 1
                     VALUE_Str = VALUE_Str & Dstr.Substring(I, 1)
                     If Dstr.Substring(I, 1) = " " Then
                         Exit For
@@ -208,7 +207,7 @@ Partial Public Class Form1
             idex = InStr(Dstr, "SIG")
             If idex > 0 Then
                 VALUE_Str = ""
-                For I = idex + 3 To Dstr.Length
+                For I = idex + 3 To Dstr.Length - 1
                     VALUE_Str = VALUE_Str & Dstr.Substring(I, 1)
                     If Dstr.Substring(I, 1) = " " Then
                         Exit For
@@ -225,7 +224,7 @@ Partial Public Class Form1
             idex = InStr(Dstr, "QD" & Current_SJK)
             If idex > 0 Then
                 VALUE_Str = ""
-                For I = idex + ("QD" & Current_SJK).Length To Dstr.Length
+                For I = idex + ("QD" & Current_SJK).Length To Dstr.Length - 1
                     VALUE_Str = VALUE_Str & Dstr.Substring(I, 1)
                     If Dstr.Substring(I, 1) = " " Then
                         Exit For
@@ -242,7 +241,7 @@ Partial Public Class Form1
             idex = InStr(Dstr, "DBSL" & Current_SJK)
             If idex > 0 Then
                 VALUE_Str = ""
-                For I = idex + ("DBSL" & Current_SJK).Length To Dstr.Length
+                For I = idex + ("DBSL" & Current_SJK).Length To Dstr.Length - 1
                     VALUE_Str = VALUE_Str & Dstr.Substring(I, 1)
                     If Dstr.Substring(I, 1) = " " Then
                         Exit For
@@ -270,27 +269,6 @@ Partial Public Class Form1
             CMD.Parameters.AddWithValue("@RTU_NO", If(RTU(index).NO, ""))
             CMD.Parameters.AddWithValue("@TAG", lc)
             ' Times are passed as strings in the current culture's format, not as DateTime values.
-            CMD.Parameters.AddWithValue("@FBSJ", CStr(FBSJ))
-            CMD.Parameters.AddWithValue("@GCSJ", CStr(GCSJ))
-            CMD.Parameters.AddWithValue("@SJK", I_A_Value)
-            CMD.Parameters.AddWithValue("@XJK", I_B_Value)
-            CMD.Parameters.AddWithValue("@GD", I_C_Value)
-            CMD.Parameters.AddWithValue("@JD", V_A_Value)
-            CMD.Parameters.AddWithValue("@GC", V_B_Value)
-            CMD.Parameters.AddWithValue("@VT", SF_B_Value)
-            CMD.Parameters.AddWithValue("@SIG", SF_C_Value)
-            CMD.Parameters.AddWithValue("@DMBH", If(Current_SJK, ""))
-            CMD.Parameters.AddWithValue("@WD", SF_A_Value)
-            CMD.Parameters.AddWithValue("@GCJZ", V_C_Value)
-            CMD.Parameters.AddWithValue("@QD", SF1)
-            CMD.Parameters.AddWithValue("@DBSL", SZ1)
-            CMD.ExecuteNonQuery()
-            CMD.Dispose()
-            CMD = New OleDbCommand
-            CMD.Connection = CONN
-            CMD.CommandText = "insert into   [BW37T]  ([RTU_NO], [TAG], [GNM], [FBSJ], [GCSJ], [SJK], [XJK], [GD], [JD], [GC], [VT], [SIG], [DMBH], [WD], [GCJZ],[QD],[DBSL]) values(?, ? , '37',?,?, ? , ? , ? , ?,? , ? , ? ,?, ? , ?,?,? ) "
-            CMD.Parameters.AddWithValue("@RTU_NO", If(RTU(index).NO, ""))
-            CMD.Parameters.AddWithValue("@TAG", lc)
             CMD.Parameters.AddWithValue("@FBSJ", CStr(FBSJ))
             CMD.Parameters.AddWithValue("@GCSJ", CStr(GCSJ))
             CMD.Parameters.AddWithValue("@SJK", I_A_Value)
@@ -366,7 +344,7 @@ Partial Public Class Form1
                 VALUE_Str = ""
                 ' Unlike DO_37, an "M" value is not mapped to 0. It fails the Double conversion
                 ' and no RTU_2E row is written.
-                For I = idex + 2 To Dstr.Length
+                For I = idex + 2 To Dstr.Length - 1
                     VALUE_Str = VALUE_Str & Dstr.Substring(I, 1)
                     If Dstr.Substring(I, 1) = " " Then
                         Exit For
@@ -379,7 +357,7 @@ Partial Public Class Form1
             idex = InStr(Dstr, "VT")
             If idex > 0 Then
                 VALUE_Str = ""
-                For I = idex + 2 To Dstr.Length
+                For I = idex + 2 To Dstr.Length - 1
                     VALUE_Str = VALUE_Str & Dstr.Substring(I, 1)
                     If Dstr.Substring(I, 1) = " " Then
                         Exit For
@@ -391,7 +369,7 @@ Partial Public Class Form1
             idex = InStr(Dstr, "SIG")
             If idex > 0 Then
                 VALUE_Str = ""
-                For I = idex + 3 To Dstr.Length
+                For I = idex + 3 To Dstr.Length - 1
                     VALUE_Str = VALUE_Str & Dstr.Substring(I, 1)
                     If Dstr.Substring(I, 1) = " " Then
                         Exit For

@@ -204,7 +204,7 @@ Partial Public Class Form1
             str = Now.ToString("yyMMddHHmmss")
             ' The station code comes from the form-wide RTU_ZXZBH rather than from the device
             ' entry, and it is not defaulted when empty.
-            SendStr = RTU(index).NO & RTU_ZXZBH & "0451528014" & Chr("&H02") & "0000" & str & "0102"""
+            SendStr = RTU(index).NO & RTU_ZXZBH & "0451528014" & Chr("&H02") & "0000" & str & "0102"
             ReDim SendBuffer(SendStr.Length + 5)
             SendBuffer(0) = "&H01"
             For j = 1 To SendStr.Length

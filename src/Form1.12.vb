@@ -323,8 +323,8 @@ Partial Public Class Form1
                         ' keep their new values.
                         d = MCU_SEN(k).CGQ_A * (DS.Tables(0).Rows(i)("d_value") ^ 2 - Math.Pow(MCU_SEN(k).CGQ_K1, 2)) + MCU_SEN(k).CGQ_B * (DS.Tables(0).Rows(i)("d_wd") - MCU_SEN(k).CGQ_T0) + MCU_SEN(k).CGQ_K2 + MCU_SEN(k).CGQ_K3 * ((DS.Tables(0).Rows(i)("d_value") - MCU_SEN(k).CGQ_K4) * MCU_SEN(k).CGQ_K5)
                         ' The markers are bound by position in the order D_D, mcu_no, mcu_mk,
-                        ' mcu_dh, so the AddWithValue order below must stay the same.
-                        SQL = "update s_data set D_D=? where mcu_no=? and mcu_mk=? and mcu_dh=? "
+                        ' mcu_dh, d_time, so the AddWithValue order below must stay the same.
+                        SQL = "update s_data set D_D=? where mcu_no=? and mcu_mk=? and mcu_dh=? and d_time=? "
                         APP_CMD = New OleDb.OleDbCommand
                         APP_CMD.CommandText = SQL
                         APP_CMD.Connection = CONN
@@ -332,6 +332,7 @@ Partial Public Class Form1
                         APP_CMD.Parameters.AddWithValue("@mcu_no", MCU_SEN(k).MCU_NO)
                         APP_CMD.Parameters.AddWithValue("@mcu_mk", MCU_SEN(k).MCU_MK)
                         APP_CMD.Parameters.AddWithValue("@mcu_dh", MCU_SEN(k).MCU_DH)
+                        APP_CMD.Parameters.AddWithValue("@d_time", DS.Tables(0).Rows(i)("d_time"))
                         APP_CMD.ExecuteNonQuery()
                         APP_CMD.Dispose()
                     End If

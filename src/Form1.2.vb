@@ -149,7 +149,7 @@ Partial Public Class Form1
                 InitRW()
 
                 Timer1.Enabled = True
-                ToolStripStatusLabel4.Text = String.Format("{0:yyyy-MM-dd HH:mm}", Now.ToString)
+                ToolStripStatusLabel4.Text = String.Format("{0:yyyy-MM-dd HH:mm}", Now)
 
                 Me.Size = Screen.PrimaryScreen.WorkingArea.Size
             Catch ex As Exception
@@ -201,12 +201,12 @@ Partial Public Class Form1
                 Str = Str + Mid("00" & Hex(value(I)), ("00" & Hex(value(I))).Length - 1, 2) + " "
             Next
             Str = Str.Trim
-            If checkSerial_str = True Then MCU_SET_CZ.DataStr = DDD
             ' This walks the "XX " groups three characters at a time. Trim drops the trailing
             ' space, so the last group is read as "XX" without it.
             For I = 1 To Str.Length Step 3
                 DDD = DDD & Chr("&H" & Trim(Mid(Str, I, 3)))
             Next
+            If checkSerial_str = True Then MCU_SET_CZ.DataStr = DDD
             ' Every packet gets a "$" reply before its content is checked.
             myServer.SendData(System.Text.Encoding.Default.GetBytes("$"), IPAddress, Port)  '向终端发送信息
             ' Frames under 30 characters are matched against each station's Pnum. Every station
@@ -435,19 +435,22 @@ Partial Public Class Form1
     End Sub
 
     Private Sub SerialPort1_DataReceived(sender As Object, e As SerialDataReceivedEventArgs) Handles SerialPort1.DataReceived
-        Try
-            ' The wait lets the whole message arrive so one Read takes it all. It blocks the
-            ' serial event thread for 2 seconds per event.
-            Thread.Sleep(2000) '等待接收数据
-            ' When BytesToRead is 0, ReDim BBB(-1) gives an empty array and Read copies nothing.
-            ReDim BBB(SerialPort1.BytesToRead - 1) '获取缓存中字节数，然后定义byte类型数组BBB的大小
-            SerialPort1.Read(BBB, 0, BBB.Length) '将串口缓冲区数据读入BBB
-            ' BBB is a shared field. It is overwritten by the next serial event, so
-            ' EventReceiveData must read it during this synchronous Invoke.
-            Me.Invoke(New EventHandler(AddressOf EventReceiveData)) '通过事件调用EventReceiveData 子程序
-        Catch ex As Exception
-            log.Error("串口数据接收异常：" & ex.ToString)
-        End Try
+        ' Events can overlap on pool threads; one at a time reads into BBB and hands it on.
+        SyncLock SerialPort1
+            Try
+                ' The wait lets the whole message arrive so one Read takes it all. It blocks the
+                ' serial event thread for 2 seconds per event.
+                Thread.Sleep(2000) '等待接收数据
+                ' When BytesToRead is 0, ReDim BBB(-1) gives an empty array and Read copies nothing.
+                ReDim BBB(SerialPort1.BytesToRead - 1) '获取缓存中字节数，然后定义byte类型数组BBB的大小
+                SerialPort1.Read(BBB, 0, BBB.Length) '将串口缓冲区数据读入BBB
+                ' BBB is a shared field. It is overwritten by the next serial event, so
+                ' EventReceiveData must read it during this synchronous Invoke.
+                Me.Invoke(New EventHandler(AddressOf EventReceiveData)) '通过事件调用EventReceiveData 子程序
+            Catch ex As Exception
+                log.Error("串口数据接收异常：" & ex.ToString)
+            End Try
+        End SyncLock
 
     End Sub
 End Class

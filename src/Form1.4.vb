@@ -29,7 +29,7 @@ Partial Public Class Form1
             Next
             ' The two checksum characters are the high and low byte of the sum of character codes.
             ' Example: a sum of 4660 (&H1234) gives Chr(&H12) followed by Chr(&H34).
-            m_Checksum = Chr(CInt("&H" & Hex(Sum / 256))) & Chr(CInt("&H" & Hex(Sum Mod 256)))
+            m_Checksum = Chr(CInt("&H" & Hex(Sum \ 256))) & Chr(CInt("&H" & Hex(Sum Mod 256)))
             If m_Checksum <> Mid(Mystr, InStrRev(Mystr, " ") + 1, 2) Then
                 ' A mismatch only sets ReceiveErrID to 11. The message is still parsed, stored and
                 ' logged below.
@@ -444,6 +444,8 @@ Partial Public Class Form1
                                     Else
                                         MCU_SEN(a).D_Value = 0
                                     End If
+                                    ' Calibrated with the temperature, as ZXN is: A*(D_Value-K1)*K5 + B*(D_WD-T0) + K2.
+                                    MCU_SEN(a).D_D = MCU_SEN(a).CGQ_A * (MCU_SEN(a).D_Value - MCU_SEN(a).CGQ_K1) * MCU_SEN(a).CGQ_K5 + MCU_SEN(a).CGQ_B * (MCU_SEN(a).D_WD - MCU_SEN(a).CGQ_T0) + MCU_SEN(a).CGQ_K2
 
                                     MCU_SEN(a).D_YX = "正常"
                                     If MCU_SEN(a).D_D < MCU_SEN(a).CGQ_MIN Then
@@ -496,7 +498,7 @@ Partial Public Class Form1
                                 If InStr(Mtr, "Switch" + MCU_SEN(a).MCU_DH + "=") > 0 Then
 
                                     Dim T As String = ""
-                                    For i = InStr(Mtr, "Switch=") + 7 To Mtr.Length
+                                    For i = InStr(Mtr, "Switch" + MCU_SEN(a).MCU_DH + "=") + 8 To Mtr.Length
                                         If Mid(Mtr, i, 1) <> " " Then
                                             T = T + Mid(Mtr, i, 1)
                                         Else
@@ -509,7 +511,7 @@ Partial Public Class Form1
 
                                 If InStr(Mtr, "T" + MCU_SEN(a).MCU_DH + "=") > 0 Then
                                     Dim T As String = ""
-                                    For i = InStr(Mtr, "T" + MCU_SEN(a).MCU_DH + "=") + 2 To Mtr.Length
+                                    For i = InStr(Mtr, "T" + MCU_SEN(a).MCU_DH + "=") + 3 To Mtr.Length
                                         If Mid(Mtr, i, 1) <> " " Then
                                             T = T + Mid(Mtr, i, 1)
                                         Else
@@ -520,7 +522,7 @@ Partial Public Class Form1
                                 End If
                                 If InStr(Mtr, "W" + MCU_SEN(a).MCU_DH + "=") > 0 Then
                                     Dim T As String = ""
-                                    For i = InStr(Mtr, "W" + MCU_SEN(a).MCU_DH + "=") + 2 To Mtr.Length
+                                    For i = InStr(Mtr, "W" + MCU_SEN(a).MCU_DH + "=") + 3 To Mtr.Length
                                         If Mid(Mtr, i, 1) <> " " Then
                                             T = T + Mid(Mtr, i, 1)
                                         Else
@@ -577,7 +579,7 @@ Partial Public Class Form1
                                 If InStr(Mtr, "Water" + MCU_SEN(a).MCU_DH + "=") > 0 Then
 
                                     Dim T As String = ""
-                                    For i = InStr(Mtr, "Water" + MCU_SEN(a).MCU_DH + "=") + 6 To Mtr.Length
+                                    For i = InStr(Mtr, "Water" + MCU_SEN(a).MCU_DH + "=") + 7 To Mtr.Length
                                         If Mid(Mtr, i, 1) <> " " Then
                                             T = T + Mid(Mtr, i, 1)
                                         Else

@@ -118,8 +118,7 @@ Partial Public Class Form1
     Private Sub 图片另存为ToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles 图片另存为ToolStripMenuItem.Click
         Try
 
-            SaveFileDialog1.ShowDialog()
-            Chart1.SaveImage(SaveFileDialog1.FileName + ".jpg", System.Drawing.Imaging.ImageFormat.Jpeg)
+            If SaveFileDialog1.ShowDialog() = DialogResult.OK Then Chart1.SaveImage(SaveFileDialog1.FileName + ".jpg", System.Drawing.Imaging.ImageFormat.Jpeg)
         Catch ex As Exception
             log.[Error](ex.ToString())
         End Try

@@ -190,7 +190,7 @@ Partial Public Class Form1
             log.Error(ex.ToString)
         End Try
     End Sub
-    Public Sub DO_4A(index As Integer, Dstr As String)
+    Public Sub DO_4A(index As String, Dstr As String)
         '设置电表内的时钟 
         'FEFE 68 22080006860068 1C 06 000E 20150924101357 16
         '20150924101357
@@ -212,7 +212,7 @@ Partial Public Class Form1
             log.Error(ex.ToString)
         End Try
     End Sub
-    Public Sub DO_51(index As Integer, Dstr As String)
+    Public Sub DO_51(index As String, Dstr As String)
         '取电表内的时钟
         'FEFE 68 22080006860068 | 1C 86 02 xx xx xx xx 20007532 16
         '(68 22 08 00 06 86 00 68 86 02 30 75 50 00 20 55 16) front
@@ -262,7 +262,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Public Sub DO_42(index As Integer, Dstr As String)
+    Public Sub DO_42(index As String, Dstr As String)
         '设置脉冲输出
         '01#脉冲宽度（低 1Byte，
         '高 9bit）
@@ -289,7 +289,7 @@ Partial Public Class Form1
             i = InStr(TDstr, "20") ' 读取电度 
             If i > 0 Then
                 FZ = ""
-                For m = i + 2 To TDstr.Length
+                For m = i + 2 To TDstr.Length - 1
                     FZ = FZ & TDstr.Substring(m, 1)
                     If TDstr.Substring(m, 1) = " " Then Exit For
                 Next
@@ -300,7 +300,7 @@ Partial Public Class Form1
             i = InStr(TDstr, "27") ' 读取电量 
             If i > 0 Then
                 FZ = ""
-                For m = i + 2 To TDstr.Length
+                For m = i + 2 To TDstr.Length - 1
                     FZ = FZ & TDstr.Substring(m, 1)
                     If TDstr.Substring(m, 1) = " " Then Exit For
                 Next
@@ -311,7 +311,7 @@ Partial Public Class Form1
             i = InStr(TDstr, "23") ' 无功脉冲常数
             If i > 0 Then
                 FZ = ""
-                For m = i + 2 To TDstr.Length
+                For m = i + 2 To TDstr.Length - 1
                     FZ = FZ & TDstr.Substring(m, 1)
                     If TDstr.Substring(m, 1) = " " Then Exit For
                 Next
@@ -322,7 +322,7 @@ Partial Public Class Form1
             i = InStr(TDstr, "40") 'GPRS 初始化AT命令页
             If i > 0 Then
                 FZ = ""
-                For m = i + 2 To TDstr.Length
+                For m = i + 2 To TDstr.Length - 1
                     FZ = FZ & TDstr.Substring(m, 1)
                     If TDstr.Substring(m, 1) = " " Then Exit For
                 Next
@@ -333,7 +333,7 @@ Partial Public Class Form1
             i = InStr(TDstr, "43") ' GPRS 初始化AT命令页
             If i > 0 Then
                 FZ = ""
-                For m = i + 2 To TDstr.Length
+                For m = i + 2 To TDstr.Length - 1
                     FZ = FZ & TDstr.Substring(m, 1)
                     If TDstr.Substring(m, 1) = " " Then Exit For
                 Next
@@ -345,7 +345,7 @@ Partial Public Class Form1
             i = InStr(TDstr, "44") ' 读取电度
             If i > 0 Then
                 FZ = ""
-                For m = i + 2 To TDstr.Length
+                For m = i + 2 To TDstr.Length - 1
                     FZ = FZ & TDstr.Substring(m, 1)
                     If TDstr.Substring(m, 1) = " " Then Exit For
                 Next
@@ -356,7 +356,7 @@ Partial Public Class Form1
             i = InStr(TDstr, "45") ' 读取电量
             If i > 0 Then
                 FZ = ""
-                For m = i + 2 To TDstr.Length
+                For m = i + 2 To TDstr.Length - 1
                     FZ = FZ & TDstr.Substring(m, 1)
                     If TDstr.Substring(m, 1) = " " Then Exit For
                 Next
@@ -367,7 +367,7 @@ Partial Public Class Form1
             i = InStr(TDstr, "46") ' 无功脉冲常数
             If i > 0 Then
                 FZ = ""
-                For m = i + 2 To TDstr.Length
+                For m = i + 2 To TDstr.Length - 1
                     FZ = FZ & TDstr.Substring(m, 1)
                     If TDstr.Substring(m, 1) = " " Then Exit For
                 Next
@@ -378,7 +378,7 @@ Partial Public Class Form1
             i = InStr(TDstr, "47") ' GRPS 初始化AT命令页
             If i > 0 Then
                 FZ = ""
-                For m = i + 2 To TDstr.Length
+                For m = i + 2 To TDstr.Length - 1
                     FZ = FZ & TDstr.Substring(m, 1)
                     If TDstr.Substring(m, 1) = " " Then Exit For
                 Next
@@ -390,7 +390,7 @@ Partial Public Class Form1
             i = InStr(TDstr, "48") ' GPRS 心跳报文7C
             If i > 0 Then
                 FZ = ""
-                For m = i + 2 To TDstr.Length
+                For m = i + 2 To TDstr.Length - 1
                     FZ = FZ & TDstr.Substring(m, 1)
                     If TDstr.Substring(m, 1) = " " Then Exit For
                 Next

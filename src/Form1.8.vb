@@ -32,9 +32,8 @@ Partial Public Class Form1
                 ' Values are laid out as "TAG VALUE ". InStr is 1-based and Substring is
                 ' 0-based, so for a two-character tag found at i the value starts at index i +
                 ' 2, one separator after the tag. d keeps everything up to and including the
-                ' next space. A value with no space after it makes the loop read one past the
-                ' end and throw, and the Catch logs that.
-                For j = i + 2 To Dstr.Length
+                ' next space, or to the end of the text.
+                For j = i + 2 To Dstr.Length - 1
                     d = d + Dstr.Substring(j, 1)
                     If Dstr.Substring(j, 1) = " " Then Exit For
                 Next
@@ -47,7 +46,7 @@ Partial Public Class Form1
             If i > 0 Then
                 Dim d As String
                 d = ""
-                For j = i + 2 To Dstr.Length
+                For j = i + 2 To Dstr.Length - 1
                     d = d + Dstr.Substring(j, 1)
                     If Dstr.Substring(j, 1) = " " Then Exit For
                 Next
@@ -59,7 +58,7 @@ Partial Public Class Form1
             If i > 0 Then
                 Dim d As String
                 d = ""
-                For j = i + 2 To Dstr.Length
+                For j = i + 2 To Dstr.Length - 1
                     d = d + Dstr.Substring(j, 1)
                     If Dstr.Substring(j, 1) = " " Then Exit For
 
@@ -72,7 +71,7 @@ Partial Public Class Form1
             If i > 0 Then
                 Dim d As String
                 d = ""
-                For j = i + 2 To Dstr.Length
+                For j = i + 2 To Dstr.Length - 1
                     d = d + Dstr.Substring(j, 1)
                     If Dstr.Substring(j, 1) = " " Then Exit For
 
@@ -85,7 +84,7 @@ Partial Public Class Form1
             If i > 0 Then
                 Dim d As String
                 d = ""
-                For j = i + 2 To Dstr.Length
+                For j = i + 2 To Dstr.Length - 1
                     d = d + Dstr.Substring(j, 1)
                     If Dstr.Substring(j, 1) = " " Then Exit For
 
@@ -98,7 +97,7 @@ Partial Public Class Form1
             If i > 0 Then
                 Dim d As String
                 d = ""
-                For j = i + 2 To Dstr.Length
+                For j = i + 2 To Dstr.Length - 1
                     d = d + Dstr.Substring(j, 1)
                     If Dstr.Substring(j, 1) = " " Then Exit For
 
@@ -110,7 +109,7 @@ Partial Public Class Form1
             If i > 0 Then
                 Dim d As String
                 d = ""
-                For j = i + 2 To Dstr.Length
+                For j = i + 2 To Dstr.Length - 1
                     d = d + Dstr.Substring(j, 1)
                     If Dstr.Substring(j, 1) = " " Then Exit For
 
@@ -122,7 +121,7 @@ Partial Public Class Form1
             If i > 0 Then
                 Dim d As String
                 d = ""
-                For j = i + 2 To Dstr.Length
+                For j = i + 2 To Dstr.Length - 1
                     d = d + Dstr.Substring(j, 1)
                     If Dstr.Substring(j, 1) = " " Then Exit For
 
@@ -134,7 +133,7 @@ Partial Public Class Form1
             If i > 0 Then
                 Dim d As String
                 d = ""
-                For j = i + 2 To Dstr.Length
+                For j = i + 2 To Dstr.Length - 1
                     d = d + Dstr.Substring(j, 1)
                     If Dstr.Substring(j, 1) = " " Then Exit For
 
@@ -146,7 +145,7 @@ Partial Public Class Form1
             If i > 0 Then
                 Dim d As String
                 d = ""
-                For j = i + 2 To Dstr.Length
+                For j = i + 2 To Dstr.Length - 1
                     d = d + Dstr.Substring(j, 1)
                     If Dstr.Substring(j, 1) = " " Then Exit For
 
@@ -198,7 +197,7 @@ Partial Public Class Form1
             If i > 0 Then
                 Dim d As String
                 d = ""
-                For j = i + 2 To Dstr.Length
+                For j = i + 2 To Dstr.Length - 1
                     d = d + Dstr.Substring(j, 1)
                     If Dstr.Substring(j, 1) = " " Then Exit For
                 Next
@@ -221,7 +220,7 @@ Partial Public Class Form1
                 d = ""
                 ' This is a three-character tag, so the value starts one position later than
                 ' for two-character tags.
-                For j = i + 3 To Dstr.Length
+                For j = i + 3 To Dstr.Length - 1
                     d = d + Dstr.Substring(j, 1)
                     If Dstr.Substring(j, 1) = " " Then Exit For
                 Next
@@ -236,7 +235,7 @@ Partial Public Class Form1
             If i > 0 Then
                 Dim d As String
                 d = ""
-                For j = i + 2 To Dstr.Length
+                For j = i + 2 To Dstr.Length - 1
                     d = d + Dstr.Substring(j, 1)
                     If Dstr.Substring(j, 1) = " " Then Exit For
 
@@ -246,13 +245,13 @@ Partial Public Class Form1
         Catch ex As Exception
             log.Error(ex.ToString)
         End Try
-        ' This block and the FL and AI blocks below sit outside any Try, so an exception from
-        ' reading past the end here propagates out of DO_30.
+        ' This block and the FL and AI blocks below sit outside any Try; each value ends at a
+        ' space or at the end of the text.
         i = InStr(Dstr, "PT")
         If i > 0 Then
             Dim d As String
             d = ""
-            For j = i + 2 To Dstr.Length
+            For j = i + 2 To Dstr.Length - 1
                 d = d + Dstr.Substring(j, 1)
                 If Dstr.Substring(j, 1) = " " Then Exit For
 
@@ -308,7 +307,7 @@ Partial Public Class Form1
             If i > 0 Then
                 Dim d As String
                 d = ""
-                For j = i + 3 To Dstr.Length
+                For j = i + 3 To Dstr.Length - 1
                     d = d + Dstr.Substring(j, 1)
                     If Dstr.Substring(j, 1) = " " Then Exit For
 
@@ -319,7 +318,7 @@ Partial Public Class Form1
             If i > 0 Then
                 Dim d As String
                 d = ""
-                For j = i + 3 To Dstr.Length
+                For j = i + 3 To Dstr.Length - 1
                     d = d + Dstr.Substring(j, 1)
                     If Dstr.Substring(j, 1) = " " Then Exit For
                 Next
@@ -345,7 +344,7 @@ Partial Public Class Form1
         If i > 0 Then
             Dim d As String
             d = ""
-            For j = i + 2 To Dstr.Length
+            For j = i + 2 To Dstr.Length - 1
                 d = d + Dstr.Substring(j, 1)
                 If Dstr.Substring(j, 1) = " " Then Exit For
             Next
@@ -360,7 +359,7 @@ Partial Public Class Form1
         If i > 0 Then
             Dim d As String
             d = ""
-            For j = i + 2 To Dstr.Length
+            For j = i + 2 To Dstr.Length - 1
                 d = d + Dstr.Substring(j, 1)
                 If Dstr.Substring(j, 1) = " " Then Exit For
 
@@ -443,7 +442,7 @@ Partial Public Class Form1
                         If i > 0 Then
                             Dim d As String
                             d = ""
-                            For j = i + Len(MARR(1)) To Dstr.Length
+                            For j = i + Len(MARR(1)) To Dstr.Length - 1
                                 d = d + Dstr.Substring(j, 1)
                                 If Dstr.Substring(j, 1) = " " Then Exit For
 
@@ -461,7 +460,7 @@ Partial Public Class Form1
                         If i > 0 Then
                             Dim d As String
                             d = ""
-                            For j = i + Len(MARR(1) & MCU_SEN(k).MCU_DH) To Dstr.Length
+                            For j = i + Len(MARR(1) & MCU_SEN(k).MCU_DH) To Dstr.Length - 1
                                 d = d + Dstr.Substring(j, 1)
                                 If Dstr.Substring(j, 1) = " " Then Exit For
 
@@ -480,7 +479,7 @@ Partial Public Class Form1
                     If i > 0 Then
                         Dim d As String
                         d = ""
-                        For j = i + 3 To Dstr.Length
+                        For j = i + 3 To Dstr.Length - 1
                             d = d + Dstr.Substring(j, 1)
                             If Dstr.Substring(j, 1) = " " Then Exit For
                         Next

@@ -40,10 +40,9 @@ Partial Public Class Form1
             i = InStr(Dstr, "SJK")
             If i > 0 Then
                 STR = ""
-                ' Characters are collected up to and including the first space, so each value must
-                ' be followed by a space. A value at the very end of the report makes Substring
-                ' run past the end and throw.
-                For K As Integer = i + 2 To Dstr.Length
+                ' Characters are collected up to and including the first space, or to the end of
+                ' the report.
+                For K As Integer = i + 2 To Dstr.Length - 1
                     STR = STR & Dstr.Substring(K, 1)
                     If Dstr.Substring(K, 1) = " " Then
                         Exit For
@@ -57,7 +56,7 @@ Partial Public Class Form1
                 STR = ""
                 ' Starting at i + key length skips one character after the key. For "SJK01 12.5 ",
                 ' DC_DMBM is "01" and the value read is "12.5".
-                For K As Integer = i + ("SJK" & DC_DMBM).Length To Dstr.Length
+                For K As Integer = i + ("SJK" & DC_DMBM).Length To Dstr.Length - 1
                     STR = STR & Dstr.Substring(K, 1)
                     If Dstr.Substring(K, 1) = " " Then
                         Exit For
@@ -76,7 +75,7 @@ Partial Public Class Form1
             i = InStr(Dstr, "XJK" & DC_DMBM)
             If i > 0 Then
                 STR = ""
-                For K As Integer = i + ("XJK" & DC_DMBM).Length To Dstr.Length
+                For K As Integer = i + ("XJK" & DC_DMBM).Length To Dstr.Length - 1
                     STR = STR & Dstr.Substring(K, 1)
                     If Dstr.Substring(K, 1) = " " Then
                         Exit For
@@ -92,7 +91,7 @@ Partial Public Class Form1
             i = InStr(Dstr, "GD" & DC_DMBM)
             If i > 0 Then
                 STR = ""
-                For K As Integer = i + ("GD" & DC_DMBM).Length To Dstr.Length
+                For K As Integer = i + ("GD" & DC_DMBM).Length To Dstr.Length - 1
                     STR = STR & Dstr.Substring(K, 1)
                     If Dstr.Substring(K, 1) = " " Then
                         Exit For
@@ -108,7 +107,7 @@ Partial Public Class Form1
             i = InStr(Dstr, "JD" & DC_DMBM)
             If i > 0 Then
                 STR = ""
-                For K As Integer = i + ("JD" & DC_DMBM).Length To Dstr.Length
+                For K As Integer = i + ("JD" & DC_DMBM).Length To Dstr.Length - 1
                     STR = STR & Dstr.Substring(K, 1)
                     If Dstr.Substring(K, 1) = " " Then
                         Exit For
@@ -124,7 +123,7 @@ Partial Public Class Form1
             i = InStr(Dstr, "GC" & DC_DMBM)
             If i > 0 Then
                 STR = ""
-                For K As Integer = i + ("GC" & DC_DMBM).Length To Dstr.Length
+                For K As Integer = i + ("GC" & DC_DMBM).Length To Dstr.Length - 1
                     STR = STR & Dstr.Substring(K, 1)
                     If Dstr.Substring(K, 1) = " " Then
                         Exit For
@@ -140,7 +139,7 @@ Partial Public Class Form1
             i = InStr(Dstr, "GCJZ")
             If i > 0 Then
                 STR = ""
-                For K As Integer = i + 4 To Dstr.Length
+                For K As Integer = i + 4 To Dstr.Length - 1
                     STR = STR & Dstr.Substring(K, 1)
                     If Dstr.Substring(K, 1) = " " Then
                         Exit For
@@ -157,7 +156,7 @@ Partial Public Class Form1
             i = InStr(Dstr, "AI")
             If i > 0 Then
                 STR = ""
-                For K As Integer = i + 2 To Dstr.Length
+                For K As Integer = i + 2 To Dstr.Length - 1
                     STR = STR & Dstr.Substring(K, 1)
                     If Dstr.Substring(K, 1) = " " Then
                         Exit For
@@ -173,7 +172,7 @@ Partial Public Class Form1
             i = InStr(Dstr, "VT")
             If i > 0 Then
                 STR = ""
-                For K As Integer = i + 2 To Dstr.Length
+                For K As Integer = i + 2 To Dstr.Length - 1
                     STR = STR & Dstr.Substring(K, 1)
                     If Dstr.Substring(K, 1) = " " Then
                         Exit For
@@ -189,7 +188,7 @@ Partial Public Class Form1
             i = InStr(Dstr, "SIG")
             If i > 0 Then
                 STR = ""
-                For K As Integer = i + 3 To Dstr.Length
+                For K As Integer = i + 3 To Dstr.Length - 1
                     STR = STR & Dstr.Substring(K, 1)
                     If Dstr.Substring(K, 1) = " " Then
                         Exit For
@@ -205,7 +204,7 @@ Partial Public Class Form1
             i = InStr(Dstr, "QD" & DC_DMBM)
             If i > 0 Then
                 STR = ""
-                For K As Integer = i + ("QD" & DC_DMBM).Length To Dstr.Length
+                For K As Integer = i + ("QD" & DC_DMBM).Length To Dstr.Length - 1
                     STR = STR & Dstr.Substring(K, 1)
                     If Dstr.Substring(K, 1) = " " Then
                         Exit For
@@ -221,7 +220,7 @@ Partial Public Class Form1
             i = InStr(Dstr, "DBSL" & DC_DMBM)
             If i > 0 Then
                 STR = ""
-                For K As Integer = i + ("DBSL" & DC_DMBM).Length To Dstr.Length
+                For K As Integer = i + ("DBSL" & DC_DMBM).Length To Dstr.Length - 1
                     STR = STR & Dstr.Substring(K, 1)
                     If Dstr.Substring(K, 1) = " " Then
                         Exit For
@@ -267,35 +266,10 @@ Partial Public Class Form1
             CMD.ExecuteNonQuery()
             CMD.Dispose()
 
-            CMD = New OleDbCommand
-            CMD.Connection = CONN
-
-            CMD.CommandText = "insert into   BW  " _
-                                & "([RTUNO], [TAG], [GNM], [FBSJ], [GCSJ], [SJK], [XJK], [GD], [JD], [GC], " _
-                & "[VT], [SIG], [DMBM], [WD], [GCJZ],[QD],[DBSL]) values(?, ? , '32',?,?, " _
-                & "? , ? , ? , ?,? , ? , ? ,?, ? , ?,?,? ) "
-            CMD.Parameters.AddWithValue("?", RTU(index).NO & "")
-            CMD.Parameters.AddWithValue("?", tia)
-            CMD.Parameters.AddWithValue("?", CStr(DTTime))
-            CMD.Parameters.AddWithValue("?", CStr(VVV))
-            CMD.Parameters.AddWithValue("?", DC_SJK)
-            CMD.Parameters.AddWithValue("?", DC_XJK)
-            CMD.Parameters.AddWithValue("?", DC_GD)
-            CMD.Parameters.AddWithValue("?", DC_JD)
-            CMD.Parameters.AddWithValue("?", DC_GC)
-            CMD.Parameters.AddWithValue("?", DC_VT)
-            CMD.Parameters.AddWithValue("?", DC_SIG)
-            CMD.Parameters.AddWithValue("?", DC_DMBM & "")
-            CMD.Parameters.AddWithValue("?", DC_WD)
-            CMD.Parameters.AddWithValue("?", DC_GCJZ)
-            CMD.Parameters.AddWithValue("?", DC_QD)
-            CMD.Parameters.AddWithValue("?", DC_DBSL)
-
-            CMD.ExecuteNonQuery()
-            CMD.Dispose()
-
         Catch ex As Exception
             log.Error(ex.ToString)
+        Finally
+            If CMD IsNot Nothing Then CMD.Dispose()
         End Try
     End Sub
 
@@ -324,7 +298,7 @@ Partial Public Class Form1
             i = InStr(Dstr, "DRN")
             If i > 0 Then
                 STR = ""
-                For K As Integer = i + 2 To Dstr.Length
+                For K As Integer = i + 2 To Dstr.Length - 1
                     STR = STR & Dstr.Substring(K, 1)
                     If Dstr.Substring(K, 1) = " " Then
                         Exit For
@@ -347,16 +321,19 @@ Partial Public Class Form1
                     i = InStr(Dstr, ARR(1) & MCU_SEN(Z).MCU_DH)
                     If i > 0 Then '@LDJD0101    3.3762V
                         ' This takes everything after the key plus one separator character to the
-                        ' end of the report, so later fields follow this sensor's readings.
+                        ' end of the report; the readings end at the next key below.
                         STR = Dstr.Substring(i + Len(ARR(1) & MCU_SEN(Z).MCU_DH), Dstr.Length - i - Len(ARR(1) & MCU_SEN(Z).MCU_DH))
                         STR = STR.Trim
                         ' Each space-separated token is one interval's reading. Val keeps only the
                         ' leading number, so "3.3762V" gives 3.3762. A token with no leading
                         ' number gives 0.
-                        DD = STR.Split(" ")
+                        DD = STR.Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries)
                         ' ss holds the first reading's time, the TT value, as a string.
                         ss = VVV
                         For Y As Integer = 0 To UBound(DD)
+                            ' A token that begins with a letter, other than the "M" of a missing
+                            ' reading, is the next field's key.
+                            If DD(Y) <> "M" And Char.IsLetter(DD(Y), 0) Then Exit For
                             ' "M" tokens write nothing but still advance the time below, so later
                             ' readings keep their slots.
                             If DD(Y) <> "M" Then
@@ -389,6 +366,7 @@ Partial Public Class Form1
                                         CM.ExecuteNonQuery()
                                         CM.Dispose()
                                     Else
+                                        CM.Dispose()
                                         CM = New OleDbCommand
                                         CM.CommandText = "insert  into [s_data_38] ([MCU_NO],[MCU_MK],[MCU_DH],[D_Time],[B_Time], [D_WD])" _
                                        & "values(?,?,?,?,?,?)"

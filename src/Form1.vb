@@ -141,10 +141,10 @@ Partial Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' This runs on Disposed, after the window is already being torn down. Declining or a wrong
-    ''' password does not keep the form alive; it only skips ending the process.
+    ''' This runs on FormClosing, before the window is torn down. Declining or a wrong password
+    ''' cancels the close, so the server keeps running.
     ''' </summary>
-    Private Sub Form1_Disposed(sender As Object, e As System.EventArgs) Handles Me.Disposed
+    Private Sub Form1_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         log.Info("窗口要被销毁！")
         Try
             If MsgBox("非常重要： 该程序是服务器程序，要一直运行接收数据，是否真要退出？", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
@@ -161,12 +161,13 @@ Partial Public Class Form1
                 End If
 
             End If
-            ' This is reached when the user answers No or the password does not match, and
-            ' disposal then carries on.
+            ' This is reached when the user answers No or the password does not match, and the
+            ' close is cancelled.
             log.Info("窗口要被销毁！")
+            e.Cancel = True
         Catch ex As Exception
             ' Any exception here, including one from closing the server, is logged and the process
-            ' is ended rather than left half disposed.
+            ' is ended rather than left with its server half closed.
             log.Error("窗口退出异常： " & ex.ToString())
             End
         End Try

@@ -112,8 +112,7 @@ Public Class RTU_SET
             DC.Parameters.AddWithValue("@D_position", D_Position.Text.Trim)
             DC.Parameters.AddWithValue("@MCU_NO", SEN_NO.Text.Trim)
             DC.Connection = MCU.Form1.CONN
-            DC.ExecuteNonQuery()
-            MsgBox("修改成功！")
+            If DC.ExecuteNonQuery() > 0 Then MsgBox("修改成功！") Else MsgBox("错误数据！")
             FillGrid()
         Catch ex As Exception
             MsgBox("错误：" & ex.ToString)
@@ -123,13 +122,11 @@ Public Class RTU_SET
     Private Sub Button4_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
         Try
             DC = New OleDb.OleDbCommand
-            ' This removes every row with this sensor number. It still reports success when no row
-            ' matched.
+            ' This removes every row with this sensor number.
             DC.CommandText = "delete from  S_Ttable  where [MCU_NO]=?"
             DC.Parameters.AddWithValue("@MCU_NO", SEN_NO.Text.Trim)
             DC.Connection = MCU.Form1.CONN
-            DC.ExecuteNonQuery()
-            MsgBox("删除成功！")
+            If DC.ExecuteNonQuery() > 0 Then MsgBox("删除成功！") Else MsgBox("错误数据！")
             FillGrid()
         Catch ex As Exception
             MsgBox(ex.ToString)

@@ -14,8 +14,8 @@ Public Class SEN_SET
     Private Sub SEN_SET_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         '将传感器表中不重复的MCU_No复制到mcu表中
         Try
-            ' S_MCU is emptied first and then refilled from S_SEN. Any exception is swallowed, so
-            ' a failure after this delete leaves S_MCU holding only the rows inserted so far.
+            ' S_MCU is emptied first and then refilled from S_SEN. A failure after this delete
+            ' leaves S_MCU holding only the rows inserted so far, and is shown.
             DC = New OleDbCommand
             DC.CommandText = "delete from  S_MCU"
             DC.Connection = Form1.CONN
@@ -38,7 +38,7 @@ Public Class SEN_SET
                 DC.Dispose()
             Next
         Catch ex As Exception
-
+            MsgBox(ex.ToString)
         End Try
         ' Runs whether or not the rebuild above succeeded.
         Me.Dispose()

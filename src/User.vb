@@ -84,7 +84,7 @@ Public Class User
                 fillGrid()
 
             Catch ex As Exception
-
+                MsgBox(ex.ToString())
             End Try
 
         End If
@@ -98,8 +98,7 @@ Public Class User
             command.CommandText = "update s_user set u_password='888'  where u_name=?"
             command.Parameters.AddWithValue("@u_name", _name.Text.Trim())
             command.Connection = Form1.CONN
-            command.ExecuteNonQuery()
-            MsgBox("重置成功！")
+            If command.ExecuteNonQuery() > 0 Then MsgBox("重置成功！") Else MsgBox("请正确填写用户名！")
 
         Catch ex As Exception
             MsgBox(ex.ToString())
@@ -115,11 +114,10 @@ Public Class User
             command.CommandText = "delete from  s_user   where u_name=?"
             command.Parameters.AddWithValue("@u_name", _name.Text.Trim())
             command.Connection = Form1.CONN
-            command.ExecuteNonQuery()
-            MsgBox("删除成功！")
+            If command.ExecuteNonQuery() > 0 Then MsgBox("删除成功！") Else MsgBox("请正确填写用户名！")
             fillGrid()
         Catch ex As Exception
-
+            MsgBox(ex.ToString())
         End Try
     End Sub
 End Class

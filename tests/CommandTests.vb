@@ -16,12 +16,18 @@ Public Class CommandTests
         Return s
     End Function
 
+    ''' <summary>This thread's command screen, loaded.</summary>
+    Private Function Commands() As MCU_SET_CZ
+        Dim screen = MCU.My.MyProject.Forms.MCU_SET_CZ
+        Click(screen, "MCU_SET_CZ_Load")
+        Return screen
+    End Function
+
     <Fact>
     Public Sub EachCommandSendsItsFrameAndTheClockAnswerShows()
         Sensor("0000000002", "ZX", "1", "R-ZX", 0, 500)
         Dim s = Online("0000000001", "13800000001")
-        Dim screen = MCU.My.MyProject.Forms.MCU_SET_CZ
-        Click(screen, "MCU_SET_CZ_Load")
+        Dim screen = Commands()
         screen.TextBox1.Text = "1 5 10"
         Dim codes As New List(Of String)
         For Each button In {"Button1_Click", "Button2_Click", "Button3_Click", "Button4_Click", "Button5_Click", "Button6_Click"}
@@ -51,10 +57,25 @@ Public Class CommandTests
     End Sub
 
     <Fact>
+    Public Sub AnswersOfAStationNumberAboveTheIntegerRangeShow()
+        Dim s = Online("3000000001", "13800000003")
+        Dim screen = Commands()
+        screen.TextBox1.Text = "1 5 10"
+        ' The button, the function code of the answer, its time and fields, and what the screen shows.
+        Dim answers = {({"Button3_Click", "51", "103000", "", CStr(New DateTime(2024, 12, 15, 10, 30, 0))}),
+                       ({"Button4_Click", "4A", "113000", "", CStr(New DateTime(2024, 12, 15, 11, 30, 0))}),
+                       ({"Button2_Click", "42", "103000", "20 5 ", "5"})}
+        For Each a In answers
+            Click(screen, a(0))
+            s.Send(Hydrology("0130000000010451" & a(1) & "8010" & ChrW(2) & "0000241215" & a(2) & "ST 3000000001 " & a(3)))
+            Assert.True(WaitFor(Function() screen.TextBox2.Text = a(4)), a(1) & ": " & screen.TextBox2.Text)
+        Next
+    End Sub
+
+    <Fact>
     Public Sub McuTextGoesOutAndItsReplyShows()
         Dim s = Online("00001", "13800000002")
-        Dim screen = MCU.My.MyProject.Forms.MCU_SET_CZ
-        Click(screen, "MCU_SET_CZ_Load")
+        Dim screen = Commands()
         screen.TextBox1.Text = "Info?"
         Click(screen, "Button7_Click")
         Assert.True(WaitFor(Function() s.Received.EndsWith("MCU32 00001 Info?" & vbCrLf)), s.Received)

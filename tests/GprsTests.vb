@@ -38,15 +38,31 @@ Public Class GprsTests
     End Sub
 
     <Fact>
-    Public Sub SwitchBlockStoresItsRow()
-        Sensor("00001", "1", "", "M-KGN", 0, 100)
+    Public Sub SwitchWaterAndResistanceBlocksReadTheirChannel()
+        Sensor("00001", "1", "1", "M-KGN", 0, 100)
+        Sensor("00001", "2", "1", "M-SWN", 0, 100)
+        Sensor("00001", "3", "1", "M-RrN", 0, 100, "cgq_a=10,cgq_k1=0.25,cgq_k5=1,cgq_b=2,cgq_t0=5")
         Start()
-        Connect().Send("Sn=00001 T=23.5 Supply=12.6  2024-01-05 10:20 M1KGN Switch=00FF T=25.0 W=3.5 XX")
-        Assert.True(WaitFor(Function() Rows("select * from s_data_kgn").Rows.Count = 1))
-        Dim row = Rows("select d_kg, d_t, d_w from s_data_kgn").Rows(0)
-        Assert.Equal("11111111", row("d_kg"))
-        Assert.Equal(25.0, row("d_t"))
-        Assert.Equal(3.5, row("d_w"))
+        Dim t = "  2024-01-05 10:20 "
+        Connect().Send("Sn=00001 T=23.5 Supply=12.6" & t & "M1KGN Switch1=00FF T1=25.0 W1=3.5 W8=0" & t & "M2SWN Water1=3.25" & t & "M3RrN r1=4 R1=2 r8=0 XX")
+        Assert.True(WaitFor(Function() Rows("select * from s_bw").Rows.Count = 1))
+        Assert.Equal({"11111111", 25.0, 3.5}, Rows("select d_kg, d_t, d_w from s_data_kgn").Rows(0).ItemArray)
+        Assert.Equal(3.25, Rows("select d_d from s_data where mcu_mk='2'").Rows(0)(0))
+        ' The resistance block: r + R as the temperature, R / r as the value, then A*(M-K1)*K5 + B*(T-T0) + K2.
+        Assert.Equal({6.0, 0.5, 4.5}, Rows("select d_wd, d_value, d_d from s_data where mcu_mk='3'").Rows(0).ItemArray)
+    End Sub
+
+    <Fact>
+    Public Sub ChecksumWithALowByteOfHalfOrMoreIsAccepted()
+        Sensor("00001", "1", "1", "M-ZXN", 0, 100)
+        Start()
+        Dim body = "Sn=00001 T=23.5 Supply=12.6  2024-01-05 10:20 M1ZXN M1=1200 T1=25.0 T8=0 "
+        Dim sum = body.Substring(body.IndexOf("M"c)).Sum(Function(c) AscW(c))
+        Assert.True(sum Mod 256 >= 128)
+        Main.ReceiveErrID = 0
+        Connect().Send(System.Text.Encoding.ASCII.GetBytes(body).Concat({CByte(sum \ 256), CByte(sum Mod 256)}).ToArray())
+        Assert.True(WaitFor(Function() Rows("select * from s_bw").Rows.Count = 1))
+        Assert.Equal(0, Main.ReceiveErrID)
     End Sub
 
     <Fact>
@@ -67,6 +83,24 @@ Public Class GprsTests
         Assert.Equal("在线", Rows("select line from mcu_sta where mcu_no='0000000001'").Rows(0)(0))
         Assert.Equal(1, Rows("select * from s_data_sta").Rows.Count)
         Assert.True(WaitFor(Function() s.Received.Contains("0000000001010451378010")))
+    End Sub
+
+    <Fact>
+    Public Sub ReportWhoseLastValueEndsTheTextKeepsIt()
+        SensorZX()
+        Start()
+        Main.DO_30("0000000001", "241215103000ST 0000000001 H TT 2412151030 PT 35.2", "30")
+        Assert.Equal(35.2, Rows("select d_acc from s_rain").Rows(0)(0))
+    End Sub
+
+    <Fact>
+    Public Sub TimedReadingsEndAtTheNextKey()
+        SensorZX()
+        Start()
+        Connect().Send(Hydrology("0100000000010451388010" & ChrW(2) & "0001241215103000ST 0000000001 H TT 2412151030 DRN5 ZX1 1000  1001 WD1 25.0 "))
+        Assert.True(WaitFor(Function() Rows("select * from s_bw").Rows.Count = 1))
+        Dim readings = Rows("select d_time, d_value from s_data_38 order by d_time").Rows.Cast(Of DataRow).Select(Function(r) CDate(r(0)).ToString("HH:mm") & " " & r(1))
+        Assert.Equal({"10:30 1000", "10:35 1001"}, readings)
     End Sub
 
     <Fact>

@@ -42,7 +42,7 @@ Public Class LoginTests
     <Fact>
     Public Sub ForwardingSettingsEditMappingsThenRecount()
         Sensor("0000000001", "ZX", "1", "R-ZX", 0, 500, "cgq_a=0.001,cgq_k1=900,cgq_b=0.5,cgq_t0=20")
-        Sql("insert into s_data (mcu_no,mcu_mk,mcu_dh,d_time,d_value,d_wd,d_d) values('0000000001','ZX','1','2024-01-05 10:00',1000,25,0)")
+        Sql("insert into s_data (mcu_no,mcu_mk,mcu_dh,d_time,d_value,d_wd,d_d) values('0000000001','ZX','1','2024-01-05 10:00',1000,25,0),('0000000001','ZX','1','2024-01-05 11:00',1100,25,0)")
         Start()
         Dim mappings As New List(Of String)
         Modal(Sub() Click(Main, "数据转发设置ToolStripMenuItem_Click"),
@@ -60,7 +60,7 @@ Public Class LoginTests
                   mappings.Add(Rows("select * from s_ttable").Rows.Count)
               End Sub)
         Assert.Equal({"0000000001-ZX-1/应力-gpm_stress/7", "0000000001-ZX-1/应力-gpm_stress/8", "0"}, mappings)
-        Assert.Equal(192.5, Rows("select d_d from s_data").Rows(0)(0))
+        Assert.Equal({192.5, 402.5}, Rows("select d_d from s_data order by d_time").Rows.Cast(Of DataRow).Select(Function(r) r(0)))
     End Sub
 
     <Fact>

@@ -51,6 +51,10 @@ Public Class ScreenTests
         Click(users, "Button1_Click")
         Assert.Equal({"op1", "888", 2, 1}, Rows("select u_name, u_password, qx, state from s_user where u_name='op1'").Rows(0).ItemArray)
         users.QX.SelectedIndex = 0
+        users.BZ.Text = New String("备"c, 201)
+        Assert.Single(Modal(Sub() Click(users, "Button2_Click")))
+        Assert.Equal(2, Rows("select qx from s_user where u_name='op1'").Rows(0)(0))
+        users.BZ.Text = ""
         Click(users, "Button2_Click")
         Assert.Equal(1, Rows("select qx from s_user where u_name='op1'").Rows(0)(0))
         Sql("update s_user set u_password='abc' where u_name='op1'")
@@ -91,6 +95,13 @@ Public Class ScreenTests
         ' A second read waits for its own reply.
         Click(collect, "Button3_Click")
         Assert.False(WaitFor(Function() collect.TextBox1.Text.Contains("已接收"), 3))
+        ' All units, with no MCU unit online and the serial port closed: the RTU is still read.
+        s(1).Dispose()
+        Assert.True(WaitFor(Function() myMCU.Skip(1).Count(Function(m) m.Net_state = "在线") = 1))
+        Dim reads = s(0).Received.Length
+        collect.CheckBox1.Checked = True
+        Click(collect, "Button1_Click")
+        Assert.True(WaitFor(Function() s(0).Received.Substring(reads).Contains("0000000001010451378010")))
         collect.Timer1.Enabled = False
     End Sub
 

@@ -32,11 +32,26 @@ Public Class WindowTests
             Dim curve = Enumerable.Range(0, area.Width).Count(Function(x) Enumerable.Range(0, area.Height).Any(Function(y) shot.GetPixel(x, y).ToArgb() = Color.Blue.ToArgb()))
             Assert.True(curve > area.Width \ 2, curve & " of " & area.Width)
         End Using
+        ' Save as, cancelled: no picture is written.
+        IO.File.Delete(".jpg")
+        Modal(Sub() Click(Main, "图片另存为ToolStripMenuItem_Click"))
+        Assert.False(IO.File.Exists(".jpg"))
         Main.Hide()
         Main.TabControl1.SelectedTab = Main.TabPage1
         Call_("TreeView1_AfterSelect", Main.TreeView1, New TreeViewEventArgs(Main.TreeView1.Nodes(0)))
         Assert.Equal(3, Main.DataGridView1.Rows.Count)
         Assert.Equal("00002", Main.DataGridView1.Rows(0).Cells("设备编号").Value)
+    End Sub
+
+    <Fact>
+    Public Sub ClosingTheWindowAndAnsweringNoKeepsTheServerRunning()
+        Start()
+        WithoutLoad()
+        Main.Show()
+        Assert.Equal({"非常重要： 该程序是服务器程序，要一直运行接收数据，是否真要退出？"}, Modal(Sub() Main.Close()))
+        Assert.False(Main.IsDisposed)
+        Assert.True(Main.Visible)
+        Main.Hide()
     End Sub
 
     <Fact>
