@@ -37,6 +37,7 @@ Public Class QueryTests
         Start()
         Dim rain = MCU.My.MyProject.Forms.Data_Rain
         Click(rain, "Data_Rain_Load")
+        ' The query before any station is chosen does nothing.
         Click(rain, "Button1_Click")
         Dim h = rain.TreeView1.Handle
         rain.TreeView1.SelectedNode = rain.TreeView1.Nodes(0).Nodes(0)
