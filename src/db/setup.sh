@@ -5,8 +5,14 @@
 set -e
 here=$(cd "$(dirname "$0")" && pwd)
 cluster=$(pg_lsclusters -h | awk 'NR==1 {print $1, $2}')
+# With no server answering, a socket lock left by the last one is stale, even where its PID is
+# still taken (a zombie that nothing reaps, on a copy of this machine): PostgreSQL would refuse it.
+if su postgres -c "pg_isready -q"; [ $? = 2 ]; then
+    rm -f /var/run/postgresql/.s.PGSQL.$(pg_lsclusters -h | awk 'NR==1 {print $3}').lock
+fi
 pg_ctlcluster $cluster start 2>/dev/null || true
-until su postgres -c "pg_isready -q"; do sleep 1; done
+for i in $(seq 60); do su postgres -c "pg_isready -q" && break; sleep 1; done
+su postgres -c "pg_isready -q" || { echo "PostgreSQL did not start:"; tail -5 /var/log/postgresql/postgresql-*.log; exit 1; }
 psql_su() { su postgres -c "psql -v ON_ERROR_STOP=1 -q $*"; }
 psql_su "-tc \"SELECT 1 FROM pg_roles WHERE rolname='mcu'\"" | grep -q 1 || psql_su "-c \"CREATE ROLE mcu LOGIN PASSWORD 'mcu'\""
 for pair in mcu:mcu.sql mcu_remote:remote.sql; do
