@@ -4,11 +4,12 @@
 # that is there is kept, unless --fresh is given.
 set -e
 here=$(cd "$(dirname "$0")" && pwd)
-cluster=$(pg_lsclusters -h | awk 'NR==1 {print $1, $2}')
+read -r version name port _ < <(pg_lsclusters -h)
+cluster="$version $name"
 # With no server answering, a socket lock left by the last one is stale, even where its PID is
 # still taken (a zombie that nothing reaps, on a copy of this machine): PostgreSQL would refuse it.
 if su postgres -c "pg_isready -q"; [ $? = 2 ]; then
-    rm -f /var/run/postgresql/.s.PGSQL.$(pg_lsclusters -h | awk 'NR==1 {print $3}').lock
+    rm -f /var/run/postgresql/.s.PGSQL.$port.lock
 fi
 pg_ctlcluster $cluster start 2>/dev/null || true
 for i in $(seq 60); do su postgres -c "pg_isready -q" && break; sleep 1; done
