@@ -193,7 +193,6 @@ Partial Public Class Form1
             Dim Str As String
             Dim DDD As String
             Dim O_CONN As System.Data.OleDb.OleDbCommand
-            Dim C As Int32
             Dim tmeid As String
             For I = 0 To Len - 1
                 ' Each byte becomes exactly two hex digits: "00" & Hex(10) is "00A", and the last

@@ -168,9 +168,6 @@ Partial Public Class Form1
     End Sub
 
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
-        Dim RTC() As String = New String(2) {}
-        Dim SetTime() As String = New String(1) {}
-        Dim flag As Integer
         Try
             ToolStripStatusLabel4.Text = String.Format("{0:yyyy-MM-dd HH:mm}", Now)
             Dim n As Integer = Minute(Now())
@@ -345,8 +342,6 @@ Partial Public Class Form1
 
     Public Sub StartRW(ByVal mcu_no As String, ByVal B() As String, ByVal C() As String)
         Dim cmd As OleDbCommand = New OleDbCommand()
-        Dim CMH As OleDbDataAdapter = New OleDbDataAdapter
-        Dim DT As DataSet = New DataSet
         Is_star_RW = False
         Try
             If SerialPort1.IsOpen Then
@@ -447,12 +442,9 @@ Partial Public Class Form1
     End Sub
 
     Private Sub ListView1_DoubleClick(sender As Object, e As EventArgs) Handles ListView1.DoubleClick
-        Dim E1 As String
-        Dim E2 As String
         Try
 
-            E1 = ListView1.SelectedItems(0).SubItems(2).Text
-            MsgF.Mytxt = E1
+            MsgF.Mytxt = ListView1.SelectedItems(0).SubItems(2).Text
             MsgF.ShowDialog()
         Catch ex As Exception
             log.[Error](ex.ToString())

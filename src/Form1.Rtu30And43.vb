@@ -171,7 +171,6 @@ Partial Public Class Form1
         Dim strtime As DateTime
         Dim DV As Double
         Dim DZL As Double
-        Dim FXJ As Integer = 1
         Dim DRain As Double
         Dim DACC As Double
         Dim DFL As Double

@@ -10,19 +10,11 @@ Partial Public Class Form1
 
     Public Sub DO_37(ByVal index As Integer, ByVal Dstr As String)
         Try
-            Dim KEY, RTU_NO, Tag, GNM, EN_Value As String
-            Dim 地 As String
-            Dim FBSJ, GCSJ, GCSJ1, GCSJ2, GCSJ3, GCSJ4, GCSJ5, GCSJ6 As DateTime
-            Dim I1, I2, I3 As Integer
+            Dim FBSJ, GCSJ As DateTime
             Dim Time_str As String
-            Dim Ia(), Ib(), IC(), IL() As Double
-            Dim SF1, SF2, SF3, SF4, SF5 As Double
-            Dim sz1, sz2, sz3, sz4, sz5 As Double
-            Dim DMBH As String
+            Dim SF1 As Double
+            Dim sz1 As Double
             Dim CMD As OleDbCommand
-            Dim SQL As String
-            Dim GZZT As Integer
-            Dim RowNum As Integer
 
             ' The message must start with a 12-digit yyMMddHHmmss send time. "20" is prefixed for
             ' the century and CDate parses the result under the current culture.
@@ -35,12 +27,11 @@ Partial Public Class Form1
             Time_str = Dstr.Substring(InStr(Dstr, "TT") + 2, 10)
             GCSJ = CDate("20" & Time_str.Substring(0, 2) & "-" & Time_str.Substring(2, 2) & "-" & Time_str.Substring(4, 2) & " " & Time_str.Substring(6, 2) & ":" & Time_str.Substring(8, 2))
 
-            Dim Current_BJNO, Current_SJK, Current_GWSD, Current_JWSD, Current_GRMMND, Current_NRMMND, Current_GROMBH, Current_NROMBH, Current_WD, Current_RJ, Current_QMMM As String
+            Dim Current_SJK As String
             Dim idex As Integer = 0
-            Dim Tag_Value, VALUE_Str As String
+            Dim VALUE_Str As String
             Dim I As Integer
-            Dim J, S, I1max, I2max, I3max, I4max, I5max, I6max, I7max, v1value, v2value, SF1value, SF2value, SF3value, SF4value As Double
-            Dim I_A_Value, I_B_Value, I_C_Value, V_A_Value, V_B_Value, V_C_Value, VX_A_Value, VX_B_Value, VX_C_Value, SF_A_Value, SF_B_Value, SF_C_Value, F_Value, m_value As Double
+            Dim I_A_Value, I_B_Value, I_C_Value, V_A_Value, V_B_Value, V_C_Value, SF_A_Value, SF_B_Value, SF_C_Value As Double
 
             idex = 0
             idex = InStr(Dstr, "SJK")
@@ -298,12 +289,6 @@ Partial Public Class Form1
     ''' </summary>
     Public Sub DO_2F(ByVal index As String, ByVal Dstr As String)
         Try
-            Dim KEY, RTU_NO, Tag, GNM As String
-            Dim 地 As String
-            Dim FBSJ As DateTime
-            Dim 电温 As Double
-            Dim 湿度 As Double
-            Dim 超声WD As Double
             For I As Integer = 1 To UBound(myMCU)
                 If myMCU(I).MCU_NO = index Then
                     myMCU(I).M_Time = Now
@@ -319,19 +304,14 @@ Partial Public Class Form1
 
     Public Sub DO_2E(ByVal index As Integer, ByVal Dstr As String)
         Try
-            Dim KEY, RTU_NO, Tag, GNM As String
-            Dim 地 As String
             Dim FBSJ As DateTime
             Dim 电压 As Double
             Dim 温度 As Double
             Dim 信号 As Double
 
             Dim CMD As OleDbCommand
-            Dim SQL As String
-            Dim GZZT As Integer
 
             Dim Time_str As String
-            Dim RowNum As Integer
             Dim idex As Integer
             Dim VALUE_Str As String
             Dim I As Integer

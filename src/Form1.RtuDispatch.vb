@@ -196,10 +196,6 @@ Partial Public Class Form1
         '20150924101357
         Dim Tstr As String
         Dim myDate As Date
-        Dim myFunction As String
-
-        Dim Com As OleDbCommand
-        Dim i As Integer
         Try
 
             ' "150924101357" becomes "2015-09-24 10:13:57". The text is converted to Date using
@@ -219,9 +215,6 @@ Partial Public Class Form1
         '(68 11 08 00 06 86 00 68 87 02 21 94 02 00 11 94 02 00 00 47 26 93 25 10 42 56 16) new 
         Dim Tstr As String
         Dim myDate As Date
-        Dim myFunction As String
-
-        Dim i As Integer
         Try
             Tstr = Dstr.Substring(0, 12)
             myDate = "20" & Tstr.Substring(0, 2) & "-" & Tstr.Substring(2, 2) & "-" & Tstr.Substring(4, 2) & " " & _
@@ -242,9 +235,6 @@ Partial Public Class Form1
         '(68 11 08 00 06 86 00 68 87 02 21 94 02 00 11 94 02 00 00 47 26 93 25 10 42 56 16) new 
         Dim Tstr As String
         Dim myDate As Date
-        Dim myFunction As String
-
-        Dim i As Integer
         Try
             Tstr = Dstr.Substring(0, 12)
             myDate = "20" & Tstr.Substring(0, 2) & "-" & Tstr.Substring(2, 2) & "-" & Tstr.Substring(4, 2) & " " & _
