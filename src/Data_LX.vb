@@ -1,6 +1,6 @@
 Imports System.IO.Ports
 Public Class Data_LX
-    Dim BBB As Byte()
+    Dim ReceivedBytes As Byte()
 
     Private Sub Data_LX_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
         Me.Hide()
@@ -68,14 +68,14 @@ Public Class Data_LX
     End Sub
 
     Private Sub SerialPort1_DataReceived(sender As Object, e As IO.Ports.SerialDataReceivedEventArgs) Handles SerialPort1.DataReceived
-        ' Events can overlap on pool threads; one at a time reads into BBB and shows it.
+        ' Events can overlap on pool threads; one at a time fills ReceivedBytes and shows it.
         SyncLock SerialPort1
             Form1.WaitT(1)
             Dim X As Integer
-            ' With no bytes waiting, X is -1, so BBB becomes empty and nothing is read.
+            ' With no bytes waiting, X is -1, so ReceivedBytes becomes empty and nothing is read.
             X = SerialPort1.BytesToRead - 1
-            ReDim BBB(X)
-            SerialPort1.Read(BBB, 0, X + 1)
+            ReDim ReceivedBytes(X)
+            SerialPort1.Read(ReceivedBytes, 0, X + 1)
             Try
                 ' DataReceived runs on a worker thread, so the text box is updated through Invoke on
                 ' the UI thread.
@@ -86,21 +86,21 @@ Public Class Data_LX
     End Sub
     Private Sub EventReceiveData()
         On Error Resume Next
-        Dim temp As String
-        Dim temp1 As String
+        Dim hexData As String
+        Dim asciiData As String
         Dim i As Integer
-        For i = 0 To UBound(BBB)
+        For i = 0 To UBound(ReceivedBytes)
             ' Each byte becomes two hex digits by keeping the last two characters of "00" plus its
             ' hex, e.g. 10 gives "00A", then "0A"; the loop below reads each three-character group
             ' back into one character.
-            temp = temp & Microsoft.VisualBasic.Mid("00" & Hex(BBB(i)), ("00" & Hex(BBB(i))).Length - 1, 2) & " "
+            hexData = hexData & Microsoft.VisualBasic.Mid("00" & Hex(ReceivedBytes(i)), ("00" & Hex(ReceivedBytes(i))).Length - 1, 2) & " "
         Next
-        temp = temp.Trim
-        If Len(temp) > 0 Then
-            For i = 1 To Len(temp) - 1 Step 3
-                temp1 = temp1 & Chr(CInt("&H" & Trim(Mid(temp, i, 3))))
+        hexData = hexData.Trim
+        If Len(hexData) > 0 Then
+            For i = 1 To Len(hexData) - 1 Step 3
+                asciiData = asciiData & Chr(CInt("&H" & Trim(Mid(hexData, i, 3))))
             Next
-            TextBox4.AppendText(temp1)
+            TextBox4.AppendText(asciiData)
         End If
 
     End Sub
@@ -109,29 +109,29 @@ Public Class Data_LX
         TextBox4.Enabled = False
         Dim s As String = ""
         Dim i As Integer
-        Dim [aS]() As String
-        Dim a3 As String
-        Dim S3 As String
+        Dim pieces() As String
+        Dim hexRecord As String
+        Dim record As String
         Try
             ' Each "Sn=" plus unit number marks a record start; after splitting, the marker is put
             ' back in front of each piece.
             s = TextBox4.Text.Replace("Sn=" & ComboBox2.Text, "*")
-            [aS] = s.Split("*")
-            For a As Integer = 0 To UBound([aS])
-                S3 = "Sn=" & ComboBox2.Text & " " & [aS](a)
-                a3 = ""
+            pieces = s.Split("*")
+            For a As Integer = 0 To UBound(pieces)
+                record = "Sn=" & ComboBox2.Text & " " & pieces(a)
+                hexRecord = ""
                 ' Pieces of 100 characters or fewer, including any text before the first marker,
                 ' are not stored.
-                If S3.Length > 100 Then
-                    For i = 1 To S3.Length
-                        a3 = a3 & Mid(("00" & Hex(Asc(Mid(S3, i, 1)))).ToString, ("00" & Hex(Asc(Mid(S3, i, 1)))).Length - 1, 2) & " "
+                If record.Length > 100 Then
+                    For i = 1 To record.Length
+                        hexRecord = hexRecord & Mid("00" & Hex(Asc(Mid(record, i, 1))), ("00" & Hex(Asc(Mid(record, i, 1)))).Length - 1, 2) & " "
                     Next
-                    Form1.MDF8(S3, a3)
+                    Form1.MDF8(record, hexRecord)
                 End If
             Next
             MsgBox("已全部处理完成并存入数据库！")
         Catch ex As Exception
-            MsgBox(S3 & ex.ToString)
+            MsgBox(record & ex.ToString)
         End Try
         TextBox4.Enabled = True
     End Sub

@@ -183,155 +183,155 @@ Partial Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' Handles one TCP packet. Str holds the bytes as spaced hex text and DDD holds the same bytes
-    ''' as characters. The frame is then handled as a short frame, an "Sn" frame, or a CRC-checked
-    ''' frame.
+    ''' Handles one TCP packet. hexData holds the bytes as spaced hex text and asciiData holds the
+    ''' same bytes as characters. The frame is then handled as a short frame, an "Sn" frame, or a
+    ''' CRC-checked frame.
     ''' </summary>
     Public Sub DataArrived(ByVal value() As Byte, ByVal Len As Integer, ByVal IPAddress As String, ByVal Port As String) Handles myServer.DataArrived
         Try
             Dim I As Integer
-            Dim Str As String
-            Dim DDD As String
-            Dim O_CONN As System.Data.OleDb.OleDbCommand
-            Dim tmeid As String
+            Dim hexData As String
+            Dim asciiData As String
+            Dim cmd As System.Data.OleDb.OleDbCommand
+            Dim stationNo As String
             For I = 0 To Len - 1
                 ' Each byte becomes exactly two hex digits: "00" & Hex(10) is "00A", and the last
                 ' two characters give "0A". Zero to 255 always fits.
-                Str = Str + Mid("00" & Hex(value(I)), ("00" & Hex(value(I))).Length - 1, 2) + " "
+                hexData = hexData + Mid("00" & Hex(value(I)), ("00" & Hex(value(I))).Length - 1, 2) + " "
             Next
-            Str = Str.Trim
+            hexData = hexData.Trim
             ' This walks the "XX " groups three characters at a time. Trim drops the trailing
             ' space, so the last group is read as "XX" without it.
-            For I = 1 To Str.Length Step 3
-                DDD = DDD & Chr("&H" & Trim(Mid(Str, I, 3)))
+            For I = 1 To hexData.Length Step 3
+                asciiData = asciiData & Chr("&H" & Trim(Mid(hexData, I, 3)))
             Next
-            If checkSerial_str = True Then MCU_SET_CZ.DataStr = DDD
+            If checkSerial_str = True Then MCU_SET_CZ.DataStr = asciiData
             ' Every packet gets a "$" reply before its content is checked.
             myServer.SendData(System.Text.Encoding.Default.GetBytes("$"), IPAddress, Port)  '向终端发送信息
             ' Frames under 30 characters are matched against each station's Pnum. Every station
             ' whose Pnum occurs in the frame is marked online.
-            If DDD.Length < 30 Then
+            If asciiData.Length < 30 Then
                 For I = 1 To UBound(myMCU, 1) * 1
                     ' InStr with an empty search string returns 1, so an empty Pnum would match
                     ' every frame. Pnum must have more than one character.
                     If myMCU(I).Pnum.Length > 1 Then
-                        If InStr(DDD, myMCU(I).Pnum) > 0 Then
+                        If InStr(asciiData, myMCU(I).Pnum) > 0 Then
                             myMCU(I).M_Time = Now
                             myMCU(I).Net_state = "在线"
                             myMCU(I).Net_IP = IPAddress
                             myMCU(I).Net_Port = Port
-                            O_CONN = New OleDbCommand
+                            cmd = New OleDbCommand
                             ' Deleting before inserting keeps at most one mcu_sta row per station.
-                            O_CONN.CommandText = "delete from mcu_sta where mcu_no=?"
-                            O_CONN.Parameters.AddWithValue("?", myMCU(I).MCU_NO & "")
-                            O_CONN.Connection = CONN
-                            O_CONN.ExecuteNonQuery()
-                            O_CONN.Dispose()
+                            cmd.CommandText = "delete from mcu_sta where mcu_no=?"
+                            cmd.Parameters.AddWithValue("?", myMCU(I).MCU_NO & "")
+                            cmd.Connection = CONN
+                            cmd.ExecuteNonQuery()
+                            cmd.Dispose()
 
-                            O_CONN = New OleDbCommand
-                            O_CONN.CommandText = "insert into mcu_sta ([MCU_NO],[Time],[V],[T],[Line]) values(?,?,?,?,?)"
-                            O_CONN.Parameters.AddWithValue("?", myMCU(I).MCU_NO & "")
-                            O_CONN.Parameters.AddWithValue("?", myMCU(I).M_Time)
-                            O_CONN.Parameters.AddWithValue("?", myMCU(I).M_V)
-                            O_CONN.Parameters.AddWithValue("?", myMCU(I).M_T)
-                            O_CONN.Parameters.AddWithValue("?", myMCU(I).Net_state)
-                            O_CONN.Connection = CONN
-                            O_CONN.ExecuteNonQuery()
-                            O_CONN.Dispose()
+                            cmd = New OleDbCommand
+                            cmd.CommandText = "insert into mcu_sta ([MCU_NO],[Time],[V],[T],[Line]) values(?,?,?,?,?)"
+                            cmd.Parameters.AddWithValue("?", myMCU(I).MCU_NO & "")
+                            cmd.Parameters.AddWithValue("?", myMCU(I).M_Time)
+                            cmd.Parameters.AddWithValue("?", myMCU(I).M_V)
+                            cmd.Parameters.AddWithValue("?", myMCU(I).M_T)
+                            cmd.Parameters.AddWithValue("?", myMCU(I).Net_state)
+                            cmd.Connection = CONN
+                            cmd.ExecuteNonQuery()
+                            cmd.Dispose()
                         End If
                     End If
                 Next
             End If
-            DataStr = Str
+            DataStr = hexData
             '===============以上为模拟串口数据，以下为MCU数据======================
             '更新SocketList控件
             If DataStr.Length > 10 Then Me.Invoke(New EventHandler(AddressOf FreshList))
             '手动下指令
             If checkGPRS_str = True Then
-                DataStr = DDD
+                DataStr = asciiData
                 Me.Invoke(New EventHandler(AddressOf GPRS_str))
             End If
             If checkRTU_str = True Then
-                DataStr = DDD
+                DataStr = asciiData
                 Me.Invoke(New EventHandler(AddressOf RTU_str))
             End If
 
             If Is_star_RW = True Then
-                Is_star_RW_OK = DDD
+                Is_star_RW_OK = asciiData
             End If
 
-            If InStr(DDD, "Sn") > 0 Then
+            If InStr(asciiData, "Sn") > 0 Then
                 For I = 1 To UBound(myMCU, 1) * 1
                     ' The station number is the 5 characters after "Sn=". For "Sn=12345,..." this
                     ' gives "12345".
-                    If myMCU(I).MCU_NO = Mid(DDD, InStr(DDD, "Sn=") + 3, 5) Then
+                    If myMCU(I).MCU_NO = Mid(asciiData, InStr(asciiData, "Sn=") + 3, 5) Then
                         myMCU(I).M_Time = Now
                         ' AccRain frames refresh only the time and online state. The stored T and
                         ' V stay as they were.
-                        If InStr(DDD, "AccRain") > 0 Then
+                        If InStr(asciiData, "AccRain") > 0 Then
                         Else
-                            If InStr(DDD, "T") > 0 Then
+                            If InStr(asciiData, "T") > 0 Then
 
                                 ' Val stops at the first character that is not part of a number.
                                 ' Mid(..., 5) of "23.5,V" gives "23.5," and Val gives 23.5.
-                                myMCU(I).M_T = Val(Mid(DDD, InStr(DDD, "T") + 2, 5))
+                                myMCU(I).M_T = Val(Mid(asciiData, InStr(asciiData, "T") + 2, 5))
                             End If
-                            If InStr(DDD, "Supply") > 0 Then
+                            If InStr(asciiData, "Supply") > 0 Then
                                 ' The offset 7 skips "Supply=", so "Supply=12.3" gives "12.3".
-                                myMCU(I).M_V = Val(Mid(DDD, InStr(DDD, "Supply") + 7, 4))
+                                myMCU(I).M_V = Val(Mid(asciiData, InStr(asciiData, "Supply") + 7, 4))
                             End If
                         End If
                         myMCU(I).Net_state = "在线"
                         myMCU(I).Net_IP = IPAddress
                         myMCU(I).Net_Port = Port
-                        O_CONN = New OleDbCommand
-                        O_CONN.Connection = CONN
-                        O_CONN.CommandText = "insert into S_DATA_STA ([MCU_NO],[D_Time],[Name],[Line],[D_V],[D_AI],[D_FL],[D_SIG]) " _
+                        cmd = New OleDbCommand
+                        cmd.Connection = CONN
+                        cmd.CommandText = "insert into S_DATA_STA ([MCU_NO],[D_Time],[Name],[Line],[D_V],[D_AI],[D_FL],[D_SIG]) " _
                         & "values(?,?,?,?,?,?,?,?)"
-                        O_CONN.Parameters.AddWithValue("?", myMCU(I).MCU_NO & "")
-                        O_CONN.Parameters.AddWithValue("?", myMCU(I).M_Time)
-                        O_CONN.Parameters.AddWithValue("?", myMCU(I).Name & "")
-                        O_CONN.Parameters.AddWithValue("?", myMCU(I).Net_state)
-                        O_CONN.Parameters.AddWithValue("?", myMCU(I).M_V)
-                        O_CONN.Parameters.AddWithValue("?", myMCU(I).M_T)
-                        O_CONN.Parameters.AddWithValue("?", myMCU(I).M_FL)
-                        O_CONN.Parameters.AddWithValue("?", myMCU(I).M_SIG)
-                        O_CONN.ExecuteNonQuery()
-                        O_CONN.Dispose()
+                        cmd.Parameters.AddWithValue("?", myMCU(I).MCU_NO & "")
+                        cmd.Parameters.AddWithValue("?", myMCU(I).M_Time)
+                        cmd.Parameters.AddWithValue("?", myMCU(I).Name & "")
+                        cmd.Parameters.AddWithValue("?", myMCU(I).Net_state)
+                        cmd.Parameters.AddWithValue("?", myMCU(I).M_V)
+                        cmd.Parameters.AddWithValue("?", myMCU(I).M_T)
+                        cmd.Parameters.AddWithValue("?", myMCU(I).M_FL)
+                        cmd.Parameters.AddWithValue("?", myMCU(I).M_SIG)
+                        cmd.ExecuteNonQuery()
+                        cmd.Dispose()
 
                     End If
                 Next
-                MDF8(DDD, Str)
+                MDF8(asciiData, hexData)
             Else
                 ' The last four characters of the frame must equal CRC16 over value from index 0
                 ' to UBound - 3. A frame shorter than four characters makes Substring throw, and
                 ' the catch below logs it.
-                If DDD.Substring(DDD.Length - 4, 4) = CRC16(value, 0, UBound(value, 1) - 3) Then
+                If asciiData.Substring(asciiData.Length - 4, 4) = CRC16(value, 0, UBound(value, 1) - 3) Then
 
-                    If InStr(DDD, "ST") > 0 Or InStr(DDD, "0451") > 0 Then
+                    If InStr(asciiData, "ST") > 0 Or InStr(asciiData, "0451") > 0 Then
 
-                        If InStr(DDD, "0451") > 0 Then
+                        If InStr(asciiData, "0451") > 0 Then
                             ' InStr is 1-based and Substring is 0-based. Start InStr - 11 with
                             ' length 10 takes the 10 characters just before "0451".
-                            tmeid = DDD.Substring(InStr(DDD, "0451") - 11, 10)
+                            stationNo = asciiData.Substring(InStr(asciiData, "0451") - 11, 10)
                         End If
-                        If InStr(DDD, "ST") > 0 Then
+                        If InStr(asciiData, "ST") > 0 Then
                             ' This takes 10 characters starting one character after "ST". When
                             ' both markers are present, this value replaces the one from "0451".
-                            tmeid = DDD.Substring(InStr(DDD, "ST") + 2, 10)
+                            stationNo = asciiData.Substring(InStr(asciiData, "ST") + 2, 10)
                         End If
 
                         For I = 1 To UBound(myMCU, 1) * 1
                             ' The id is trimmed, so padding around the id in the frame still
                             ' matches.
-                            If myMCU(I).MCU_NO = tmeid.Trim Then
+                            If myMCU(I).MCU_NO = stationNo.Trim Then
                                 myMCU(I).Net_state = "在线"
                                 myMCU(I).Net_IP = IPAddress
                                 myMCU(I).Net_Port = Port
                             End If
                         Next
 
-                        RTU_Data(DDD, Str)
+                        RTU_Data(asciiData, hexData)
 
 
                     End If
@@ -388,43 +388,43 @@ Partial Public Class Form1
     Public Sub ClientClose(ByVal IP As String, ByVal Port As String) Handles myServer.ClientClose
         Try
             Dim I As Integer
-            Dim O_CONN As OleDbCommand
+            Dim cmd As OleDbCommand
             For I = 1 To UBound(myMCU, 1) * 1
                 If myMCU(I).Net_IP = IP And myMCU(I).Net_Port = Port Then
                     myMCU(I).M_Time = Now
                     myMCU(I).Net_state = "不在线"
                     myMCU(I).Net_IP = ""
                     myMCU(I).Net_Port = ""
-                    O_CONN = New OleDbCommand
-                    O_CONN.CommandText = "delete from mcu_sta where mcu_no=?"
-                    O_CONN.Parameters.AddWithValue("?", myMCU(I).MCU_NO & "")
-                    O_CONN.Connection = CONN
-                    O_CONN.ExecuteNonQuery()
+                    cmd = New OleDbCommand
+                    cmd.CommandText = "delete from mcu_sta where mcu_no=?"
+                    cmd.Parameters.AddWithValue("?", myMCU(I).MCU_NO & "")
+                    cmd.Connection = CONN
+                    cmd.ExecuteNonQuery()
 
                     ' The same command object is reused, so the old parameters must be cleared.
                     ' Otherwise the next "?" placeholders would bind to stale values.
-                    O_CONN.Parameters.Clear()
-                    O_CONN.CommandText = "insert into mcu_sta ([MCU_NO],[Time],[V],[T],[Line]) values(?,?,?,?,?)"
-                    O_CONN.Parameters.AddWithValue("?", myMCU(I).MCU_NO & "")
-                    O_CONN.Parameters.AddWithValue("?", myMCU(I).M_Time)
-                    O_CONN.Parameters.AddWithValue("?", myMCU(I).M_V)
-                    O_CONN.Parameters.AddWithValue("?", myMCU(I).M_T)
-                    O_CONN.Parameters.AddWithValue("?", myMCU(I).Net_state)
-                    O_CONN.ExecuteNonQuery()
+                    cmd.Parameters.Clear()
+                    cmd.CommandText = "insert into mcu_sta ([MCU_NO],[Time],[V],[T],[Line]) values(?,?,?,?,?)"
+                    cmd.Parameters.AddWithValue("?", myMCU(I).MCU_NO & "")
+                    cmd.Parameters.AddWithValue("?", myMCU(I).M_Time)
+                    cmd.Parameters.AddWithValue("?", myMCU(I).M_V)
+                    cmd.Parameters.AddWithValue("?", myMCU(I).M_T)
+                    cmd.Parameters.AddWithValue("?", myMCU(I).Net_state)
+                    cmd.ExecuteNonQuery()
 
-                    O_CONN.Parameters.Clear()
-                    O_CONN.CommandText = "insert into S_DATA_STA ([MCU_NO],[D_Time],[Name],[Line],[D_V],[D_AI],[D_FL],[D_SIG]) " _
+                    cmd.Parameters.Clear()
+                    cmd.CommandText = "insert into S_DATA_STA ([MCU_NO],[D_Time],[Name],[Line],[D_V],[D_AI],[D_FL],[D_SIG]) " _
                     & "values(?,?,?,?,?,?,?,?)"
-                    O_CONN.Parameters.AddWithValue("?", myMCU(I).MCU_NO & "")
-                    O_CONN.Parameters.AddWithValue("?", myMCU(I).M_Time)
-                    O_CONN.Parameters.AddWithValue("?", myMCU(I).Name & "")
-                    O_CONN.Parameters.AddWithValue("?", myMCU(I).Net_state)
-                    O_CONN.Parameters.AddWithValue("?", myMCU(I).M_V)
-                    O_CONN.Parameters.AddWithValue("?", myMCU(I).M_T)
-                    O_CONN.Parameters.AddWithValue("?", myMCU(I).M_FL)
-                    O_CONN.Parameters.AddWithValue("?", myMCU(I).M_SIG)
-                    O_CONN.ExecuteNonQuery()
-                    O_CONN.Dispose()
+                    cmd.Parameters.AddWithValue("?", myMCU(I).MCU_NO & "")
+                    cmd.Parameters.AddWithValue("?", myMCU(I).M_Time)
+                    cmd.Parameters.AddWithValue("?", myMCU(I).Name & "")
+                    cmd.Parameters.AddWithValue("?", myMCU(I).Net_state)
+                    cmd.Parameters.AddWithValue("?", myMCU(I).M_V)
+                    cmd.Parameters.AddWithValue("?", myMCU(I).M_T)
+                    cmd.Parameters.AddWithValue("?", myMCU(I).M_FL)
+                    cmd.Parameters.AddWithValue("?", myMCU(I).M_SIG)
+                    cmd.ExecuteNonQuery()
+                    cmd.Dispose()
                 End If
             Next
         Catch ex As Exception
@@ -434,16 +434,17 @@ Partial Public Class Form1
     End Sub
 
     Private Sub SerialPort1_DataReceived(sender As Object, e As SerialDataReceivedEventArgs) Handles SerialPort1.DataReceived
-        ' Events can overlap on pool threads; one at a time reads into BBB and hands it on.
+        ' Events can overlap on pool threads; one at a time fills ReceivedBytes and hands it on.
         SyncLock SerialPort1
             Try
                 ' The wait lets the whole message arrive so one Read takes it all. It blocks the
                 ' serial event thread for 2 seconds per event.
                 Thread.Sleep(2000) '等待接收数据
-                ' When BytesToRead is 0, ReDim BBB(-1) gives an empty array and Read copies nothing.
-                ReDim BBB(SerialPort1.BytesToRead - 1) '获取缓存中字节数，然后定义byte类型数组BBB的大小
-                SerialPort1.Read(BBB, 0, BBB.Length) '将串口缓冲区数据读入BBB
-                ' BBB is a shared field. It is overwritten by the next serial event, so
+                ' When BytesToRead is 0, ReDim ReceivedBytes(-1) gives an empty array and Read
+                ' copies nothing.
+                ReDim ReceivedBytes(SerialPort1.BytesToRead - 1) '获取缓存中字节数，然后定义byte类型数组ReceivedBytes的大小
+                SerialPort1.Read(ReceivedBytes, 0, ReceivedBytes.Length) '将串口缓冲区数据读入ReceivedBytes
+                ' ReceivedBytes is a shared field. It is overwritten by the next serial event, so
                 ' EventReceiveData must read it during this synchronous Invoke.
                 Me.Invoke(New EventHandler(AddressOf EventReceiveData)) '通过事件调用EventReceiveData 子程序
             Catch ex As Exception

@@ -171,7 +171,7 @@ Partial Public Class Form1
         Try
             ToolStripStatusLabel4.Text = String.Format("{0:yyyy-MM-dd HH:mm}", Now)
             Dim n As Integer = Minute(Now())
-            If intval = n Then Exit Sub
+            If LastMinute = n Then Exit Sub
             If n = 0 Then
                 If RegKey <> EncryptDes(Reg.GetCpuID(), "CHANGEME") Then
                     MsgBox("注册失败！请将机器码告知厂商申请注册码，并将正确的注册码填入。")
@@ -182,7 +182,7 @@ Partial Public Class Form1
                     SerialPort1.Open()
                 End If
             End If
-            intval = n
+            LastMinute = n
             ' The scheduled report: a collection every Task_MM minutes from Task_Btime to Task_Etime.
             If Task_run And Now >= Task_Btime And Now <= Task_Etime And Task_MM > 0 Then
                 If DateDiff(DateInterval.Minute, Task_Btime, Now) Mod Task_MM = 0 Then CJ()

@@ -23,9 +23,9 @@ Partial Public Class Form1
         Dim hexData As String = Nothing, asciiData As String = Nothing
         Dim stationNo As String = Nothing
         Try
-            For idx = 0 To UBound(BBB, 1)
+            For idx = 0 To UBound(ReceivedBytes, 1)
                 ' Pads to two digits, so 0x0A gives "0A".
-                hexData = hexData & Mid("00" & Hex(BBB(idx)), ("00" & Hex(BBB(idx))).Length - 1, 2) & " "
+                hexData = hexData & Mid("00" & Hex(ReceivedBytes(idx)), ("00" & Hex(ReceivedBytes(idx))).Length - 1, 2) & " "
             Next
             hexData = hexData.Trim()
             If Len(hexData) > 0 Then
@@ -56,7 +56,7 @@ Partial Public Class Form1
                 Else
                     ' The last four characters carry the checksum text. A frame under four
                     ' characters makes Substring throw, and that is logged below.
-                    If asciiData.Substring(asciiData.Length - 4, 4) = Module1.CRC16(BBB, 0, UBound(BBB, 1) - 3) Then
+                    If asciiData.Substring(asciiData.Length - 4, 4) = Module1.CRC16(ReceivedBytes, 0, UBound(ReceivedBytes, 1) - 3) Then
                         If InStr(asciiData, "ST") > 0 Or InStr(asciiData, "0451") > 0 Then
                             ' These are the ten characters just before "0451".
                             If InStr(asciiData, "0451") > 0 Then stationNo = asciiData.Substring(InStr(asciiData, "0451") - 11, 10)

@@ -58,7 +58,7 @@ Partial Public Class Form1
     Public isRsizeDG As Boolean
 
     '==============和GPRS相关常量
-    Public BBB() As Byte  ''''''''''''''''''''''增加
+    Public ReceivedBytes() As Byte  ''''''''''''''''''''''增加
     Public GPRS_Socket As Socket    ''''临时的socket
 
     Public GPRS_Port As Integer
@@ -111,7 +111,7 @@ Partial Public Class Form1
     Public Task_Etime As Date
     Public Task_MM As Integer
 
-    Private intval As Integer
+    Private LastMinute As Integer
 
     Public DataStr As String
 

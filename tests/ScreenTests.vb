@@ -140,7 +140,7 @@ Public Class ScreenTests
     Public Sub SerialFrameIsStoredAsANetworkOneIs()
         Sensor("0000000001", "ZX", "1", "R-ZX", 0, 500, "cgq_a=0.001,cgq_k1=900,cgq_b=0.5,cgq_t0=20")
         Start()
-        Main.BBB = Hydrology(GprsTests.Frame30)
+        Main.ReceivedBytes = Hydrology(GprsTests.Frame30)
         Call_("EventReceiveData")
         Assert.Equal(192.5, Rows("select d_d from s_data").Rows(0)(0))
         Assert.Equal(1, Rows("select * from s_bw").Rows.Count)

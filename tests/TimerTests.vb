@@ -7,7 +7,7 @@ Public Class TimerTests
     ''' <summary>One minute's tick; the tick re-checks the licence at minute 0, so that minute is waited out.</summary>
     Private Sub Tick()
         Assert.True(WaitFor(Function() Minute(Now) <> 0 And Second(Now) < 55, 70))
-        GetType(Form1).GetField("intval", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(Main, -1)
+        GetType(Form1).GetField("LastMinute", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(Main, -1)
         Main.ToolStripStatusLabel4.Text = ""
         Dim shown = String.Format("{0:yyyy-MM-dd HH:mm}", Now)
         Call_("Timer1_Tick", Main.Timer1, EventArgs.Empty)
