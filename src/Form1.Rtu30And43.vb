@@ -7,19 +7,19 @@ Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' Reads the text after the station number index and copies tagged values into
+    ''' Reads the text after the station number mcu_no and copies tagged values into
     ''' MCU_SET_CZ.DataStr. Tags are tried in the order 20, 27, 23, 40, then 43 to 48, and each
     ''' hit overwrites DataStr, so only the last tag present in that order survives.
     ''' </summary>
-    Public Sub DO_43(ByVal index As String, ByVal Dstr As String)
+    Public Sub DO_43(ByVal mcu_no As String, ByVal Dstr As String)
         Try
 
             Dim s As String
             Dim i As Integer
-            ' Keeps everything from 11 characters after the start of index. If index is found
-            ' at 1-based position 5, the kept text starts at 0-based 15. If index is absent,
+            ' Keeps everything from 11 characters after the start of mcu_no. If mcu_no is found
+            ' at 1-based position 5, the kept text starts at 0-based 15. If mcu_no is absent,
             ' InStr gives 0 and only the first 10 characters are dropped.
-            s = Dstr.Substring(InStr(Dstr, index) + 10, Dstr.Length - (InStr(Dstr, index) + 10))
+            s = Dstr.Substring(InStr(Dstr, mcu_no) + 10, Dstr.Length - (InStr(Dstr, mcu_no) + 10))
             Dstr = s
 
             i = 0
@@ -159,18 +159,18 @@ Partial Public Class Form1
 
     End Sub
     ''' <summary>
-    ''' Parses one telemetry message for station index and writes S_Rain, S_LON_LAT, mcu_sta,
+    ''' Parses one telemetry message for station mcu_no and writes S_Rain, S_LON_LAT, mcu_sta,
     ''' S_DATA_STA and s_data rows. GNM is stored unchanged as D_GNM. CONN must already be open,
     ''' since nothing here opens it.
     ''' </summary>
-    Public Sub DO_30(ByVal index As String, ByVal Dstr As String, ByVal GNM As String)
+    Public Sub DO_30(ByVal mcu_no As String, ByVal Dstr As String, ByVal GNM As String)
         Dim s As String
         Dim comm As OleDbCommand
         Dim i As Integer
-        Dim TimeDisp As DateTime
-        Dim strtime As DateTime
+        Dim GCSJ As DateTime
+        Dim FBSJ As DateTime
         Dim DV As Double
-        Dim DZL As Double
+        Dim DSIG As Double
         Dim DRain As Double
         Dim DACC As Double
         Dim DFL As Double
@@ -182,13 +182,13 @@ Partial Public Class Form1
             ' converted to DateTime with the current culture. This send time goes to M_Time,
             ' M_FBSJ and B_Time.
             s = Dstr.Substring(0, 12)
-            strtime = "20" & s.Substring(0, 2) & "-" & s.Substring(2, 2) & "-" & s.Substring(4, 2) & " " & s.Substring(6, 2) & ":" & s.Substring(8, 2) & ":" & s.Substring(10, 2)
+            FBSJ = "20" & s.Substring(0, 2) & "-" & s.Substring(2, 2) & "-" & s.Substring(4, 2) & " " & s.Substring(6, 2) & ":" & s.Substring(8, 2) & ":" & s.Substring(10, 2)
 
             ' TT carries a 10-digit yyMMddHHmm observation time without seconds, used for
             ' D_Time. A missing or short TT throws here and skips VT, SIG and PJ, which then
-            ' stay 0, while TimeDisp keeps the DateTime default.
+            ' stay 0, while GCSJ keeps the DateTime default.
             s = Dstr.Substring(InStr(Dstr, "TT") + 2, 10)
-            TimeDisp = "20" & s.Substring(0, 2) & "-" & s.Substring(2, 2) & "-" & s.Substring(4, 2) & " " & s.Substring(6, 2) & ":" & s.Substring(8, 2)
+            GCSJ = "20" & s.Substring(0, 2) & "-" & s.Substring(2, 2) & "-" & s.Substring(4, 2) & " " & s.Substring(6, 2) & ":" & s.Substring(8, 2)
 
             i = 0
             i = 0
@@ -213,7 +213,7 @@ Partial Public Class Form1
 
             i = 0
             i = InStr(Dstr, "SIG")
-            DZL = 0
+            DSIG = 0
             If i > 0 Then
                 Dim d As String
                 d = ""
@@ -224,9 +224,9 @@ Partial Public Class Form1
                     If Dstr.Substring(j, 1) = " " Then Exit For
                 Next
                 If d.Trim = "M" Then
-                    DZL = 0
+                    DSIG = 0
                 Else
-                    DZL = d.Trim
+                    DSIG = d.Trim
                 End If
 
             End If
@@ -263,8 +263,8 @@ Partial Public Class Form1
 
                     ' Arrays are used from index 1, and element 0 is never read.
                     For k = 1 To UBound(MCU_SEN)
-                        If MCU_SEN(k).MCU_NO = index Then
-                            MCU_SEN(k).D_Time = TimeDisp
+                        If MCU_SEN(k).MCU_NO = mcu_no Then
+                            MCU_SEN(k).D_Time = GCSJ
                             MCU_SEN(k).PT = DACC
                             MCU_SEN(k).PJ = DRain
 
@@ -285,9 +285,9 @@ Partial Public Class Form1
                 ' OleDb ignores the "?" names and binds values by position, so the
                 ' AddWithValue order must match the column list.
                 comm.CommandText = "insert into   S_Rain  ( [MCU_NO] ,[D_Time] ,[D_Rain] ,[D_ACC]) values(? , ?,?,? ) "
-                comm.Parameters.AddWithValue("?", index)
+                comm.Parameters.AddWithValue("?", mcu_no)
                 ' Times are bound as text in the current culture's format.
-                comm.Parameters.AddWithValue("?", CStr(TimeDisp))
+                comm.Parameters.AddWithValue("?", CStr(GCSJ))
                 comm.Parameters.AddWithValue("?", DRain)
                 comm.Parameters.AddWithValue("?", DACC)
                 comm.ExecuteNonQuery()
@@ -327,8 +327,8 @@ Partial Public Class Form1
                 comm = New OleDbCommand
                 comm.Connection = CONN
                 comm.CommandText = "insert into  S_LON_LAT  ( MCU_NO ,D_Time ,LAT ,LON) values(? , ?,?,? ) "
-                comm.Parameters.AddWithValue("?", index)
-                comm.Parameters.AddWithValue("?", CStr(TimeDisp))
+                comm.Parameters.AddWithValue("?", mcu_no)
+                comm.Parameters.AddWithValue("?", CStr(GCSJ))
                 comm.Parameters.AddWithValue("?", CStr(DLAT))
                 comm.Parameters.AddWithValue("?", CStr(DLON))
                 comm.ExecuteNonQuery()
@@ -373,11 +373,11 @@ Partial Public Class Form1
             ' This loop stops at the first matching station, while the sensor loop below
             ' processes every sensor with this number.
             For m = 1 To UBound(myMCU)
-                If myMCU(m).MCU_NO = index Then
+                If myMCU(m).MCU_NO = mcu_no Then
 
-                    myMCU(m).M_Time = strtime
+                    myMCU(m).M_Time = FBSJ
                     myMCU(m).M_V = DV
-                    myMCU(m).M_SIG = DZL
+                    myMCU(m).M_SIG = DSIG
                     myMCU(m).M_T = DWD
                     myMCU(m).M_FL = DFL
                     myMCU(m).Net_state = "在线"
@@ -410,7 +410,7 @@ Partial Public Class Form1
                     comm.Parameters.AddWithValue("?", myMCU(m).M_V)
                     comm.Parameters.AddWithValue("?", myMCU(m).M_T)
                     comm.Parameters.AddWithValue("?", myMCU(m).M_FL)
-                    comm.Parameters.AddWithValue("?", DZL)
+                    comm.Parameters.AddWithValue("?", DSIG)
                     comm.Connection = CONN
                     comm.ExecuteNonQuery()
                     comm.Dispose()
@@ -421,13 +421,13 @@ Partial Public Class Form1
             ' Any exception for one sensor ends this loop through the outer Catch, so the
             ' remaining sensors of this message are not processed.
             For k = 1 To UBound(MCU_SEN)
-                If MCU_SEN(k).MCU_NO = index Then
-                    MCU_SEN(k).M_FBSJ = strtime
-                    MCU_SEN(k).D_Time = TimeDisp
-                    MCU_SEN(k).M_GCSJ = TimeDisp
+                If MCU_SEN(k).MCU_NO = mcu_no Then
+                    MCU_SEN(k).M_FBSJ = FBSJ
+                    MCU_SEN(k).D_Time = GCSJ
+                    MCU_SEN(k).M_GCSJ = GCSJ
                     MCU_SEN(k).D_YX = "正常"
                     MCU_SEN(k).M_V = DV
-                    MCU_SEN(k).M_SIG = DZL
+                    MCU_SEN(k).M_SIG = DSIG
                     Dim MARR() As String
                     ' MCU_Index must contain a "-", otherwise MARR(1) does not exist and this
                     ' throws. The second part is replaced by MCU_MK straight away.

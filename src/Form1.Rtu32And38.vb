@@ -17,22 +17,22 @@ Partial Public Class Form1
         Dim DC_GCJZ As Double, DC_DMBM As String, DC_WD As Double, DC_QD, DC_DBSL As Double
         Dim i As Integer
         Dim STR$
-        Dim tia As Integer
+        Dim DC_TAG As Integer
         Dim CMD As OleDbCommand
 
-        Dim DTTime As DateTime
-        Dim VVV As DateTime
+        Dim FBSJ As DateTime
+        Dim GCSJ As DateTime
         Try
-            tia = 1
+            DC_TAG = 1
             ' The first 12 characters are yyMMddHHmmss, and the century "20" is prefixed. The
             ' report must have at least 12 characters, or Substring throws.
             STR = Dstr.Substring(0, 12)
-            DTTime = CDate("20" & STR.Substring(0, 2) & "-" & STR.Substring(2, 2) & "-" & STR.Substring(4, 2) & " " & STR.Substring(6, 2) & ":" & STR.Substring(8, 2) & ":" & STR.Substring(10, 2))
+            FBSJ = CDate("20" & STR.Substring(0, 2) & "-" & STR.Substring(2, 2) & "-" & STR.Substring(4, 2) & " " & STR.Substring(6, 2) & ":" & STR.Substring(8, 2) & ":" & STR.Substring(10, 2))
             ' InStr is 1-based and Substring is 0-based. So InStr + 2 starts one character past
             ' "TT", skipping a separator, and then reads 10 digits yyMMddHHmm with no seconds. If
             ' "TT" is absent, InStr returns 0 and the read starts at index 2 of the report.
             STR = Dstr.Substring(InStr(Dstr, "TT") + 2, 10)
-            VVV = CDate("20" & STR.Substring(0, 2) & "-" & STR.Substring(2, 2) & "-" & STR.Substring(4, 2) & " " & STR.Substring(6, 2) & ":" & STR.Substring(8, 2))
+            GCSJ = CDate("20" & STR.Substring(0, 2) & "-" & STR.Substring(2, 2) & "-" & STR.Substring(4, 2) & " " & STR.Substring(6, 2) & ":" & STR.Substring(8, 2))
             i = 0
             ' The code after the first "SJK" is taken up to the next space. Every key built with
             ' DC_DMBM depends on it. If there is no "SJK", DC_DMBM stays Nothing and those keys
@@ -234,7 +234,7 @@ Partial Public Class Form1
             End If
             ' TAG is 0 when SJK, XJK or GD is above 99, and 1 otherwise.
             If DC_SJK > 99 Or DC_XJK > 99 Or DC_GD > 99 Then
-                tia = 0
+                DC_TAG = 0
             End If
             CMD = New OleDbCommand
             CMD.Connection = CONN
@@ -246,10 +246,10 @@ Partial Public Class Form1
                 & "[VT], [SIG], [DMBM], [WD], [GCJZ],[QD],[DBSL]) values(?, ? , '32',?,?, " _
                 & "? , ? , ? , ?,? , ? , ? ,?, ? , ?,?,? ) "
             CMD.Parameters.AddWithValue("?", RTU(index).NO & "")
-            CMD.Parameters.AddWithValue("?", tia)
+            CMD.Parameters.AddWithValue("?", DC_TAG)
             ' Times are stored as strings in the current culture's date format.
-            CMD.Parameters.AddWithValue("?", CStr(DTTime))
-            CMD.Parameters.AddWithValue("?", CStr(VVV))
+            CMD.Parameters.AddWithValue("?", CStr(FBSJ))
+            CMD.Parameters.AddWithValue("?", CStr(GCSJ))
             CMD.Parameters.AddWithValue("?", DC_SJK)
             CMD.Parameters.AddWithValue("?", DC_XJK)
             CMD.Parameters.AddWithValue("?", DC_GD)
@@ -275,22 +275,21 @@ Partial Public Class Form1
 
     ''' <summary>
     ''' Parses a function code 38 report into s_data_38. A report can carry several readings per
-    ''' sensor, taken DRN minutes apart. Here index is a station number compared with MCU_NO, not an
-    ''' array position.
+    ''' sensor, taken DRN minutes apart.
     ''' </summary>
-    Sub DO_38(ByVal index As String, ByVal Dstr As String)
+    Sub DO_38(ByVal mcu_no As String, ByVal Dstr As String)
         Me.Tag = 1
         Dim i As Integer
         Dim STR As String, NUM As Integer
         Dim CMD As OleDbCommand
 
-        Dim DTTime As DateTime
-        Dim VVV As DateTime
+        Dim FBSJ As DateTime
+        Dim GCSJ As DateTime
         Try
             STR = Dstr.Substring(0, 12)
-            DTTime = CDate("20" & STR.Substring(0, 2) & "-" & STR.Substring(2, 2) & "-" & STR.Substring(4, 2) & " " & STR.Substring(6, 2) & ":" & STR.Substring(8, 2) & ":" & STR.Substring(10, 2))
+            FBSJ = CDate("20" & STR.Substring(0, 2) & "-" & STR.Substring(2, 2) & "-" & STR.Substring(4, 2) & " " & STR.Substring(6, 2) & ":" & STR.Substring(8, 2) & ":" & STR.Substring(10, 2))
             STR = Dstr.Substring(InStr(Dstr, "TT") + 2, 10)
-            VVV = CDate("20" & STR.Substring(0, 2) & "-" & STR.Substring(2, 2) & "-" & STR.Substring(4, 2) & " " & STR.Substring(6, 2) & ":" & STR.Substring(8, 2))
+            GCSJ = CDate("20" & STR.Substring(0, 2) & "-" & STR.Substring(2, 2) & "-" & STR.Substring(4, 2) & " " & STR.Substring(6, 2) & ":" & STR.Substring(8, 2))
 
             i = 0
             ' The digits right after "DRN", up to a space, give the interval in minutes. Val
@@ -313,7 +312,7 @@ Partial Public Class Form1
             ' Entry 0 of MCU_SEN is never read.
             For Z As Integer = 1 To UBound(MCU_SEN)
 
-                If MCU_SEN(Z).MCU_NO = index Then
+                If MCU_SEN(Z).MCU_NO = mcu_no Then
                     ' MCU_Index must contain a "-". ARR(1) is the key prefix, and "WD" selects the
                     ' temperature path. Without a "-", the exception stops all remaining sensors
                     ' and the grid refresh.
@@ -329,7 +328,7 @@ Partial Public Class Form1
                         ' number gives 0.
                         DD = STR.Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries)
                         ' ss holds the first reading's time, the TT value, as a string.
-                        ss = VVV
+                        ss = GCSJ
                         For Y As Integer = 0 To UBound(DD)
                             ' A token that begins with a letter, other than the "M" of a missing
                             ' reading, is the next field's key.
@@ -337,7 +336,7 @@ Partial Public Class Form1
                             ' "M" tokens write nothing but still advance the time below, so later
                             ' readings keep their slots.
                             If DD(Y) <> "M" Then
-                                MCU_SEN(Z).M_FBSJ = DTTime
+                                MCU_SEN(Z).M_FBSJ = FBSJ
                                 MCU_SEN(Z).D_Time = ss
                                 If ARR(1) = "WD" Then
                                     MCU_SEN(Z).D_WD = Val(DD(Y))

@@ -12,8 +12,8 @@ Partial Public Class Form1
         Try
             Dim FBSJ, GCSJ As DateTime
             Dim Time_str As String
-            Dim SF1 As Double
-            Dim sz1 As Double
+            Dim DC_QD As Double
+            Dim DC_DBSL As Double
             Dim CMD As OleDbCommand
 
             ' The message must start with a 12-digit yyMMddHHmmss send time. "20" is prefixed for
@@ -27,11 +27,11 @@ Partial Public Class Form1
             Time_str = Dstr.Substring(InStr(Dstr, "TT") + 2, 10)
             GCSJ = CDate("20" & Time_str.Substring(0, 2) & "-" & Time_str.Substring(2, 2) & "-" & Time_str.Substring(4, 2) & " " & Time_str.Substring(6, 2) & ":" & Time_str.Substring(8, 2))
 
-            Dim Current_SJK As String
+            Dim DC_DMBM As String
             Dim idex As Integer = 0
             Dim VALUE_Str As String
             Dim I As Integer
-            Dim I_A_Value, I_B_Value, I_C_Value, V_A_Value, V_B_Value, V_C_Value, SF_A_Value, SF_B_Value, SF_C_Value As Double
+            Dim DC_SJK, DC_XJK, DC_GD, DC_JD, DC_GC, DC_GCJZ, DC_WD, DC_VT, DC_SIG As Double
 
             idex = 0
             idex = InStr(Dstr, "SJK")
@@ -45,100 +45,100 @@ Partial Public Class Form1
                         Exit For
                     End If
                 Next
-                Current_SJK = VALUE_Str.Trim
+                DC_DMBM = VALUE_Str.Trim
             End If
 
             idex = 0
-            ' If there is no "SJK" field, Current_SJK stays Nothing and this and the following
+            ' If there is no "SJK" field, DC_DMBM stays Nothing and this and the following
             ' keyed searches use the bare prefix. InStr finds only the first occurrence of each
             ' key.
-            idex = InStr(Dstr, "SJK" & Current_SJK)
+            idex = InStr(Dstr, "SJK" & DC_DMBM)
             If idex > 0 Then
                 VALUE_Str = ""
                 ' InStr is 1-based and Substring is 0-based, so adding the key length lands one
                 ' character past the key and skips the separator. The value ends at a space or at
                 ' the end of the text.
-                For I = idex + ("SJK" & Current_SJK).Length To Dstr.Length - 1
+                For I = idex + ("SJK" & DC_DMBM).Length To Dstr.Length - 1
                     VALUE_Str = VALUE_Str & Dstr.Substring(I, 1)
                     If Dstr.Substring(I, 1) = " " Then
                         Exit For
                     End If
                 Next
                 If VALUE_Str.Trim = "M" Then
-                    I_A_Value = 0
+                    DC_SJK = 0
                 Else
                     ' "M" is stored as 0. Any other non-numeric text fails this implicit Double
                     ' conversion under the current culture, so the whole message is abandoned with
                     ' nothing inserted.
-                    I_A_Value = VALUE_Str.Trim
+                    DC_SJK = VALUE_Str.Trim
                 End If
 
             End If
             idex = 0
-            idex = InStr(Dstr, "XJK" & Current_SJK)
+            idex = InStr(Dstr, "XJK" & DC_DMBM)
             If idex > 0 Then
                 VALUE_Str = ""
-                For I = idex + ("XJK" & Current_SJK).Length To Dstr.Length - 1
+                For I = idex + ("XJK" & DC_DMBM).Length To Dstr.Length - 1
                     VALUE_Str = VALUE_Str & Dstr.Substring(I, 1)
                     If Dstr.Substring(I, 1) = " " Then
                         Exit For
                     End If
                 Next
                 If VALUE_Str.Trim = "M" Then
-                    I_B_Value = 0
+                    DC_XJK = 0
                 Else
-                    I_B_Value = VALUE_Str.Trim
+                    DC_XJK = VALUE_Str.Trim
                 End If
 
             End If
             idex = 0
-            idex = InStr(Dstr, "GD" & Current_SJK)
+            idex = InStr(Dstr, "GD" & DC_DMBM)
             If idex > 0 Then
                 VALUE_Str = ""
-                For I = idex + ("GD" & Current_SJK).Length To Dstr.Length - 1
+                For I = idex + ("GD" & DC_DMBM).Length To Dstr.Length - 1
                     VALUE_Str = VALUE_Str & Dstr.Substring(I, 1)
                     If Dstr.Substring(I, 1) = " " Then
                         Exit For
                     End If
                 Next
                 If VALUE_Str.Trim = "M" Then
-                    I_C_Value = 0
+                    DC_GD = 0
                 Else
-                    I_C_Value = VALUE_Str.Trim
+                    DC_GD = VALUE_Str.Trim
                 End If
 
             End If
             idex = 0
-            idex = InStr(Dstr, "JD" & Current_SJK)
+            idex = InStr(Dstr, "JD" & DC_DMBM)
             If idex > 0 Then
                 VALUE_Str = ""
-                For I = idex + ("JD" & Current_SJK).Length To Dstr.Length - 1
+                For I = idex + ("JD" & DC_DMBM).Length To Dstr.Length - 1
                     VALUE_Str = VALUE_Str & Dstr.Substring(I, 1)
                     If Dstr.Substring(I, 1) = " " Then
                         Exit For
                     End If
                 Next
                 If VALUE_Str.Trim = "M" Then
-                    V_A_Value = 0
+                    DC_JD = 0
                 Else
-                    V_A_Value = VALUE_Str.Trim
+                    DC_JD = VALUE_Str.Trim
                 End If
 
             End If
             idex = 0
-            idex = InStr(Dstr, "GC" & Current_SJK)
+            idex = InStr(Dstr, "GC" & DC_DMBM)
             If idex > 0 Then
                 VALUE_Str = ""
-                For I = idex + ("GC" & Current_SJK).Length To Dstr.Length - 1
+                For I = idex + ("GC" & DC_DMBM).Length To Dstr.Length - 1
                     VALUE_Str = VALUE_Str & Dstr.Substring(I, 1)
                     If Dstr.Substring(I, 1) = " " Then
                         Exit For
                     End If
                 Next
                 If VALUE_Str.Trim = "M" Then
-                    V_B_Value = 0
+                    DC_GC = 0
                 Else
-                    V_B_Value = VALUE_Str.Trim
+                    DC_GC = VALUE_Str.Trim
                 End If
 
             End If
@@ -153,9 +153,9 @@ Partial Public Class Form1
                     End If
                 Next
                 If VALUE_Str.Trim = "M" Then
-                    V_C_Value = 0
+                    DC_GCJZ = 0
                 Else
-                    V_C_Value = VALUE_Str.Trim
+                    DC_GCJZ = VALUE_Str.Trim
                 End If
 
             End If
@@ -171,9 +171,9 @@ Partial Public Class Form1
                     End If
                 Next
                 If VALUE_Str.Trim = "M" Then
-                    SF_A_Value = 0
+                    DC_WD = 0
                 Else
-                    SF_A_Value = VALUE_Str.Trim
+                    DC_WD = VALUE_Str.Trim
                 End If
 
             End If
@@ -188,9 +188,9 @@ Partial Public Class Form1
                     End If
                 Next
                 If VALUE_Str.Trim = "M" Then
-                    SF_B_Value = 0
+                    DC_VT = 0
                 Else
-                    SF_B_Value = VALUE_Str.Trim
+                    DC_VT = VALUE_Str.Trim
                 End If
 
             End If
@@ -205,75 +205,73 @@ Partial Public Class Form1
                     End If
                 Next
                 If VALUE_Str.Trim = "M" Then
-                    SF_C_Value = 0
+                    DC_SIG = 0
                 Else
-                    SF_C_Value = VALUE_Str.Trim
+                    DC_SIG = VALUE_Str.Trim
                 End If
             End If
 
             idex = 0
-            idex = InStr(Dstr, "QD" & Current_SJK)
+            idex = InStr(Dstr, "QD" & DC_DMBM)
             If idex > 0 Then
                 VALUE_Str = ""
-                For I = idex + ("QD" & Current_SJK).Length To Dstr.Length - 1
+                For I = idex + ("QD" & DC_DMBM).Length To Dstr.Length - 1
                     VALUE_Str = VALUE_Str & Dstr.Substring(I, 1)
                     If Dstr.Substring(I, 1) = " " Then
                         Exit For
                     End If
                 Next
                 If VALUE_Str.Trim = "M" Then
-                    SF1 = 0
+                    DC_QD = 0
                 Else
-                    SF1 = VALUE_Str.Trim
+                    DC_QD = VALUE_Str.Trim
                 End If
 
             End If
             idex = 0
-            idex = InStr(Dstr, "DBSL" & Current_SJK)
+            idex = InStr(Dstr, "DBSL" & DC_DMBM)
             If idex > 0 Then
                 VALUE_Str = ""
-                For I = idex + ("DBSL" & Current_SJK).Length To Dstr.Length - 1
+                For I = idex + ("DBSL" & DC_DMBM).Length To Dstr.Length - 1
                     VALUE_Str = VALUE_Str & Dstr.Substring(I, 1)
                     If Dstr.Substring(I, 1) = " " Then
                         Exit For
                     End If
                 Next
                 If VALUE_Str.Trim = "M" Then
-                    SZ1 = 0
+                    DC_DBSL = 0
                 Else
-                    SZ1 = VALUE_Str.Trim
+                    DC_DBSL = VALUE_Str.Trim
                 End If
 
             End If
 
-            ' Every row written by this method has TAG 1.
-            Dim lc As Integer = 1
             CMD = New OleDbCommand
             CMD.Connection = CONN
             ' OleDb binds ? placeholders by position and ignores the @ names, so the AddWithValue
             ' calls must stay in column order. GNM is the literal '37' and takes no parameter.
-            ' Variable names do not follow the columns: WD gets the "AI" value, VT the "VT" value
-            ' and DMBH the code read after "SJK".
+            ' WD gets the "AI" value and DMBH the code read after "SJK".
             CMD.CommandText = "insert into   [BW37T]  ([RTU_NO], [TAG], [GNM], [FBSJ], [GCSJ], [SJK], [XJK], [GD], [JD], [GC], [VT], [SIG], [DMBH], [WD], [GCJZ],[QD],[DBSL]) values(?, ? , '37',?,?, ? , ? , ? , ?,? , ? , ? ,?, ? , ?,?,? ) "
             ' A Nothing unit number is sent as an empty string so that the parameter still carries
             ' a value.
             CMD.Parameters.AddWithValue("@RTU_NO", If(RTU(index).NO, ""))
-            CMD.Parameters.AddWithValue("@TAG", lc)
+            ' Every row written by this method has TAG 1.
+            CMD.Parameters.AddWithValue("@TAG", 1)
             ' Times are passed as strings in the current culture's format, not as DateTime values.
             CMD.Parameters.AddWithValue("@FBSJ", CStr(FBSJ))
             CMD.Parameters.AddWithValue("@GCSJ", CStr(GCSJ))
-            CMD.Parameters.AddWithValue("@SJK", I_A_Value)
-            CMD.Parameters.AddWithValue("@XJK", I_B_Value)
-            CMD.Parameters.AddWithValue("@GD", I_C_Value)
-            CMD.Parameters.AddWithValue("@JD", V_A_Value)
-            CMD.Parameters.AddWithValue("@GC", V_B_Value)
-            CMD.Parameters.AddWithValue("@VT", SF_B_Value)
-            CMD.Parameters.AddWithValue("@SIG", SF_C_Value)
-            CMD.Parameters.AddWithValue("@DMBH", If(Current_SJK, ""))
-            CMD.Parameters.AddWithValue("@WD", SF_A_Value)
-            CMD.Parameters.AddWithValue("@GCJZ", V_C_Value)
-            CMD.Parameters.AddWithValue("@QD", SF1)
-            CMD.Parameters.AddWithValue("@DBSL", SZ1)
+            CMD.Parameters.AddWithValue("@SJK", DC_SJK)
+            CMD.Parameters.AddWithValue("@XJK", DC_XJK)
+            CMD.Parameters.AddWithValue("@GD", DC_GD)
+            CMD.Parameters.AddWithValue("@JD", DC_JD)
+            CMD.Parameters.AddWithValue("@GC", DC_GC)
+            CMD.Parameters.AddWithValue("@VT", DC_VT)
+            CMD.Parameters.AddWithValue("@SIG", DC_SIG)
+            CMD.Parameters.AddWithValue("@DMBH", If(DC_DMBM, ""))
+            CMD.Parameters.AddWithValue("@WD", DC_WD)
+            CMD.Parameters.AddWithValue("@GCJZ", DC_GCJZ)
+            CMD.Parameters.AddWithValue("@QD", DC_QD)
+            CMD.Parameters.AddWithValue("@DBSL", DC_DBSL)
             CMD.ExecuteNonQuery()
             CMD.Dispose()
         Catch ex As Exception
@@ -284,13 +282,13 @@ Partial Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' Here index is a unit number compared with MCU_NO, not an array position. Every matching unit
-    ''' is marked online with the current time, and slot 0 of myMCU is never checked.
+    ''' Every unit numbered mcu_no is marked online with the current time, and slot 0 of myMCU is
+    ''' never checked.
     ''' </summary>
-    Public Sub DO_2F(ByVal index As String, ByVal Dstr As String)
+    Public Sub DO_2F(ByVal mcu_no As String, ByVal Dstr As String)
         Try
             For I As Integer = 1 To UBound(myMCU)
-                If myMCU(I).MCU_NO = index Then
+                If myMCU(I).MCU_NO = mcu_no Then
                     myMCU(I).M_Time = Now
                     myMCU(I).Net_state = "在线"
                 End If
@@ -387,31 +385,31 @@ Partial Public Class Form1
     ''' </summary>
     Public Sub Test_Data(ByVal index As String)
         Try
-            Dim MCU_NO As String
+            Dim SendStr As String
             Dim strTime As String
             strTime = Now.ToString("yyMMddHHmmss")
             ' Chr("&H02") relies on implicit conversion of the hex-literal string to the number 2.
-            MCU_NO = myMCU(index).MCU_NO & RTU_ZXZBH & "0451308010" & Chr("&H02") & "0001" & strTime
+            SendStr = myMCU(index).MCU_NO & RTU_ZXZBH & "0451308010" & Chr("&H02") & "0001" & strTime
             ' The frame is 0x01, one byte per payload character, 0x05, then four CRC characters.
             ' Dim sets the upper bound to Length + 5, so a 30-character payload makes a 36-byte
             ' frame.
-            Dim ADU(MCU_NO.Length + 5) As Byte
+            Dim ADU(SendStr.Length + 5) As Byte
             Dim crc As String
             ' "&H01" is converted implicitly to the byte value 1.
             ADU(0) = "&H01"
-            For I As Integer = 1 To MCU_NO.Length
+            For I As Integer = 1 To SendStr.Length
                 ' Every payload character must be single-byte. Asc of a wider character exceeds
                 ' 255, the Byte assignment overflows, and nothing is sent.
-                ADU(I) = Asc(Mid(MCU_NO, I, 1))
+                ADU(I) = Asc(Mid(SendStr, I, 1))
             Next
-            ADU(MCU_NO.Length + 1) = "&H05"
+            ADU(SendStr.Length + 1) = "&H05"
             ' The CRC is computed from the buffer before its last four slots are filled. Only the
             ' first four characters of the returned string are used.
-            crc = CRC16(ADU, 0, MCU_NO.Length + 2)
-            ADU(MCU_NO.Length + 2) = Asc(Mid(crc, 1, 1))
-            ADU(MCU_NO.Length + 3) = Asc(Mid(crc, 2, 1))
-            ADU(MCU_NO.Length + 4) = Asc(Mid(crc, 3, 1))
-            ADU(MCU_NO.Length + 5) = Asc(Mid(crc, 4, 1))
+            crc = CRC16(ADU, 0, SendStr.Length + 2)
+            ADU(SendStr.Length + 2) = Asc(Mid(crc, 1, 1))
+            ADU(SendStr.Length + 3) = Asc(Mid(crc, 2, 1))
+            ADU(SendStr.Length + 4) = Asc(Mid(crc, 3, 1))
+            ADU(SendStr.Length + 5) = Asc(Mid(crc, 4, 1))
             ' TCP and serial are independent. With an address set and the port open, the same
             ' frame goes out on both.
             If myMCU(index).Net_IP <> "" And myMCU(index).Net_Port <> "" Then
@@ -425,15 +423,15 @@ Partial Public Class Form1
         End Try
 
     End Sub
-    Public Sub Read_SD_Data(ByVal index As String, ByVal SD As String, ByVal JG As String, ByVal DH As String)
+    Public Sub Read_SD_Data(ByVal mcu_no As String, ByVal SD As String, ByVal JG As String, ByVal DH As String)
         Try
-            Dim MCU_NO As String
+            Dim SendStr As String
             Dim strTime As String
             Dim ADU() As Byte
             Dim crc As String
             Dim KS As Integer
             For I As Integer = 1 To UBound(myMCU)
-                If myMCU(I).MCU_NO = index Then
+                If myMCU(I).MCU_NO = mcu_no Then
 
                     strTime = Now.ToString("yyMMddHHmmss")
                     ' A blank centre number defaults to "01", and the default is written back into
@@ -446,19 +444,19 @@ Partial Public Class Form1
                     ' example, SD "1", JG "5" and DH "10" give 4+12+1+1+3+1+1+2 = 25, sent as
                     ' "19". The count must stay at most 255 so that X2 gives exactly two digits.
                     KS = ("ffff" & strTime & SD & Chr("&H20") & "DRN" & JG & Chr("&H20") & DH).Length
-                    MCU_NO = myMCU(I).MCU_NO & myMCU(I).MCU_ZXZBH & "04513880" & KS.ToString("X2") & Chr("&H02") & "ffff" & strTime & SD & Chr("&H20") & "DRN" & JG & Chr("&H20") & DH
+                    SendStr = myMCU(I).MCU_NO & myMCU(I).MCU_ZXZBH & "04513880" & KS.ToString("X2") & Chr("&H02") & "ffff" & strTime & SD & Chr("&H20") & "DRN" & JG & Chr("&H20") & DH
 
-                    ReDim ADU(MCU_NO.Length + 5)
+                    ReDim ADU(SendStr.Length + 5)
                     ADU(0) = "&H01"
-                    For J As Integer = 1 To MCU_NO.Length
-                        ADU(J) = Asc(Mid(MCU_NO, J, 1))
+                    For J As Integer = 1 To SendStr.Length
+                        ADU(J) = Asc(Mid(SendStr, J, 1))
                     Next
-                    ADU(MCU_NO.Length + 1) = "&H05"
-                    crc = CRC16(ADU, 0, MCU_NO.Length + 2)
-                    ADU(MCU_NO.Length + 2) = Asc(Mid(crc, 1, 1))
-                    ADU(MCU_NO.Length + 3) = Asc(Mid(crc, 2, 1))
-                    ADU(MCU_NO.Length + 4) = Asc(Mid(crc, 3, 1))
-                    ADU(MCU_NO.Length + 5) = Asc(Mid(crc, 4, 1))
+                    ADU(SendStr.Length + 1) = "&H05"
+                    crc = CRC16(ADU, 0, SendStr.Length + 2)
+                    ADU(SendStr.Length + 2) = Asc(Mid(crc, 1, 1))
+                    ADU(SendStr.Length + 3) = Asc(Mid(crc, 2, 1))
+                    ADU(SendStr.Length + 4) = Asc(Mid(crc, 3, 1))
+                    ADU(SendStr.Length + 5) = Asc(Mid(crc, 4, 1))
                     If myMCU(I).Net_IP <> "" And myMCU(I).Net_Port <> "" Then
                         Call myServer.SendData(ADU, myMCU(I).Net_IP, myMCU(I).Net_Port)
                     End If
@@ -475,36 +473,36 @@ Partial Public Class Form1
             log.Error(ex.ToString)
         End Try
     End Sub
-    Public Sub Read_Data(ByVal index As String)
+    Public Sub Read_Data(ByVal mcu_no As String)
 
 
         Try
 
-            Dim MCU_NO As String
+            Dim SendStr As String
             Dim strTime As String
             Dim ADU() As Byte
             Dim crc As String
             For I As Integer = 1 To UBound(myMCU)
-                If myMCU(I).MCU_NO = index Then
+                If myMCU(I).MCU_NO = mcu_no Then
                     strTime = Now.ToString("yyMMddHHmmss")
                     If myMCU(I).MCU_ZXZBH = "" Then
                         myMCU(I).MCU_ZXZBH = "01"
                     End If
                     ' Apart from the unit number, centre number and current local time, the header
                     ' and body are fixed.
-                    MCU_NO = myMCU(I).MCU_NO & myMCU(I).MCU_ZXZBH & "0451378010" & Chr("&H02") & "0001" & strTime
+                    SendStr = myMCU(I).MCU_NO & myMCU(I).MCU_ZXZBH & "0451378010" & Chr("&H02") & "0001" & strTime
 
-                    ReDim ADU(MCU_NO.Length + 5)
+                    ReDim ADU(SendStr.Length + 5)
                     ADU(0) = "&H01"
-                    For J As Integer = 1 To MCU_NO.Length
-                        ADU(J) = Asc(Mid(MCU_NO, J, 1))
+                    For J As Integer = 1 To SendStr.Length
+                        ADU(J) = Asc(Mid(SendStr, J, 1))
                     Next
-                    ADU(MCU_NO.Length + 1) = "&H05"
-                    crc = CRC16(ADU, 0, MCU_NO.Length + 2)
-                    ADU(MCU_NO.Length + 2) = Asc(Mid(crc, 1, 1))
-                    ADU(MCU_NO.Length + 3) = Asc(Mid(crc, 2, 1))
-                    ADU(MCU_NO.Length + 4) = Asc(Mid(crc, 3, 1))
-                    ADU(MCU_NO.Length + 5) = Asc(Mid(crc, 4, 1))
+                    ADU(SendStr.Length + 1) = "&H05"
+                    crc = CRC16(ADU, 0, SendStr.Length + 2)
+                    ADU(SendStr.Length + 2) = Asc(Mid(crc, 1, 1))
+                    ADU(SendStr.Length + 3) = Asc(Mid(crc, 2, 1))
+                    ADU(SendStr.Length + 4) = Asc(Mid(crc, 3, 1))
+                    ADU(SendStr.Length + 5) = Asc(Mid(crc, 4, 1))
                     If myMCU(I).Net_IP <> "" And myMCU(I).Net_Port <> "" Then
                         Call myServer.SendData(ADU, myMCU(I).Net_IP, myMCU(I).Net_Port)
                     End If

@@ -9,15 +9,15 @@ Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
     '-----------------------------给mcu集中器设置参数----------------------------
-    Sub Write_Para(ByVal index As String, ByVal BW As String)
-        ' Frames go to the first entry whose MCU_NO equals index; slot 0 is never searched, and an
-        ' unknown index sends nothing and reports nothing.
+    Sub Write_Para(ByVal mcu_no As String, ByVal BW As String)
+        ' Frames go to the first entry whose MCU_NO equals mcu_no; slot 0 is never searched, and an
+        ' unknown number sends nothing and reports nothing.
         Try
             Dim SendStr As String, Str2 As String, i As Integer
             Dim str As String
             Dim SendBuffer() As Byte
             For i = 1 To UBound(myMCU)
-                If myMCU(i).MCU_NO = index Then
+                If myMCU(i).MCU_NO = mcu_no Then
                     str = Now.ToString("yyMMddHHmmss")
                     ' An empty station code is replaced by "01" and stored back on the entry, so
                     ' later frames for this device also use "01".
@@ -30,7 +30,7 @@ Partial Public Class Form1
                     ' only sets a minimum width, so a BW over 239 characters makes the field three
                     ' digits and shifts every later offset.
                     Dim size As Integer = ("0000" & str & BW).Length
-                    SendStr = index & myMCU(i).MCU_ZXZBH & "04514280" & size.ToString("X2") & Chr("&H02") & "0000" & str & BW
+                    SendStr = mcu_no & myMCU(i).MCU_ZXZBH & "04514280" & size.ToString("X2") & Chr("&H02") & "0000" & str & BW
                     ' The upper bound is Length + 5, giving Length + 6 bytes: the start byte, one
                     ' byte per text character, the &H05 marker and four check characters.
                     ReDim SendBuffer(SendStr.Length + 5)
@@ -69,13 +69,13 @@ Partial Public Class Form1
         End Try
     End Sub
     '-----------------------------读mcu集中器设置参数----------------------------
-    Sub Read_Para(ByVal index As String, ByVal BW As String)
+    Sub Read_Para(ByVal mcu_no As String, ByVal BW As String)
         Try
             Dim SendStr As String, Str2 As String, i As Integer
             Dim str As String
             Dim SendBuffer() As Byte
             For i = 1 To UBound(myMCU)
-                If myMCU(i).MCU_NO = index Then
+                If myMCU(i).MCU_NO = mcu_no Then
                     str = Now.ToString("yyMMddHHmmss")
                     If myMCU(i).MCU_ZXZBH = "" Then
                         myMCU(i).MCU_ZXZBH = "01"
@@ -83,7 +83,7 @@ Partial Public Class Form1
 
                     ' Unlike Write_Para, the length field here is the fixed "13" and is not
                     ' computed from BW.
-                    SendStr = index & myMCU(i).MCU_ZXZBH & "0451438013" & Chr("&H02") & "0000" & str & BW
+                    SendStr = mcu_no & myMCU(i).MCU_ZXZBH & "0451438013" & Chr("&H02") & "0000" & str & BW
                     ReDim SendBuffer(SendStr.Length + 5)
                     SendBuffer(0) = "&H01"
                     For j = 1 To SendStr.Length
@@ -112,20 +112,20 @@ Partial Public Class Form1
         End Try
     End Sub
     '-----------------------------给mcu集中器对时----------------------------
-    Sub Write_Datetime(ByVal index As String, ByVal t As String)
+    Sub Write_Datetime(ByVal mcu_no As String, ByVal t As String)
         Try
             Dim SendStr As String, Str2 As String, i As Integer
             Dim str As String
             Dim SendBuffer() As Byte
             For i = 1 To UBound(myMCU)
-                If myMCU(i).MCU_NO = index Then
+                If myMCU(i).MCU_NO = mcu_no Then
                     If myMCU(i).MCU_ZXZBH = "" Then
                         myMCU(i).MCU_ZXZBH = "01"
                     End If
                     str = t
                     ' The caller's t is sent as given in place of the current time stamp. Its
                     ' length and format are not checked.
-                    SendStr = index & myMCU(i).MCU_ZXZBH & "04514A8010" & Chr("&H02") & "0000" & str
+                    SendStr = mcu_no & myMCU(i).MCU_ZXZBH & "04514A8010" & Chr("&H02") & "0000" & str
                     ReDim SendBuffer(SendStr.Length + 5)
                     SendBuffer(0) = "&H01"
                     For j = 1 To SendStr.Length
@@ -155,18 +155,18 @@ Partial Public Class Form1
         End Try
     End Sub
     '-----------------------------读mcu集中器日期----------------------------
-    Sub Read_Datetime(ByVal index As String)
+    Sub Read_Datetime(ByVal mcu_no As String)
         Try
             Dim SendStr As String, Str2 As String, i As Integer
             Dim str As String
             Dim SendBuffer() As Byte
             For i = 1 To UBound(myMCU)
-                If myMCU(i).MCU_NO = index Then
+                If myMCU(i).MCU_NO = mcu_no Then
                     If myMCU(i).MCU_ZXZBH = "" Then
                         myMCU(i).MCU_ZXZBH = "01"
                     End If
                     str = Now.ToString("yyMMddHHmmss")
-                    SendStr = index & myMCU(i).MCU_ZXZBH & "0451518010" & Chr("&H02") & "0000" & str
+                    SendStr = mcu_no & myMCU(i).MCU_ZXZBH & "0451518010" & Chr("&H02") & "0000" & str
                     ReDim SendBuffer(SendStr.Length + 5)
                     SendBuffer(0) = "&H01"
                     For j = 1 To SendStr.Length

@@ -143,7 +143,7 @@ Partial Public Class Form1
         End Try
     End Sub
 
-    Public Sub sendOK(index As String)
+    Public Sub sendOK(mcu_no As String)
         Try
             Dim I As Integer
             Dim myData As String
@@ -152,12 +152,12 @@ Partial Public Class Form1
             Dim myTemp As String
 
             For I = 1 To UBound(myMCU)
-                If myMCU(I).MCU_NO = index Then
+                If myMCU(I).MCU_NO = mcu_no Then
                     ' A unit that has not reported its prefix yet is given "01", which is stored
                     ' and used in the reply.
                     If myMCU(I).MCU_ZXZBH = "" Then myMCU(I).MCU_ZXZBH = "01"
                     myDate = Now.ToString("yyMMddHHmmss")
-                    myData = index & myMCU(I).MCU_ZXZBH & "0451378010" & Chr(CInt("&H02")) & "0000" & myDate
+                    myData = mcu_no & myMCU(I).MCU_ZXZBH & "0451378010" & Chr(CInt("&H02")) & "0000" & myDate
                     ' Array bounds are inclusive, so this holds Length + 6 bytes: 0x01, the
                     ' payload, 0x03 and four checksum characters. A 10-character unit number gives
                     ' a 39-character payload and a 45-byte frame.
@@ -190,7 +190,7 @@ Partial Public Class Form1
             log.Error(ex.ToString)
         End Try
     End Sub
-    Public Sub DO_4A(index As String, Dstr As String)
+    Public Sub DO_4A(mcu_no As String, Dstr As String)
         '设置电表内的时钟 
         'FEFE 68 22080006860068 1C 06 000E 20150924101357 16
         '20150924101357
@@ -208,7 +208,7 @@ Partial Public Class Form1
             log.Error(ex.ToString)
         End Try
     End Sub
-    Public Sub DO_51(index As String, Dstr As String)
+    Public Sub DO_51(mcu_no As String, Dstr As String)
         '取电表内的时钟
         'FEFE 68 22080006860068 | 1C 86 02 xx xx xx xx 20007532 16
         '(68 22 08 00 06 86 00 68 86 02 30 75 50 00 20 55 16) front
@@ -252,7 +252,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Public Sub DO_42(index As String, Dstr As String)
+    Public Sub DO_42(mcu_no As String, Dstr As String)
         '设置脉冲输出
         '01#脉冲宽度（低 1Byte，
         '高 9bit）
@@ -267,7 +267,7 @@ Partial Public Class Form1
         Try
             ' Skips 11 characters from where the unit number's text starts and keeps the rest. If
             ' the number is not found, InStr returns 0 and the slice starts at index 10.
-            DD = Dstr.Substring(InStr(Dstr, index) + 10, Dstr.Length - (InStr(Dstr, index) + 10))
+            DD = Dstr.Substring(InStr(Dstr, mcu_no) + 10, Dstr.Length - (InStr(Dstr, mcu_no) + 10))
             TDstr = DD
             ' Order matters here. Every key that is found overwrites DataStr, so the last key in
             ' this list that appears decides the final value.
