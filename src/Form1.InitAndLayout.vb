@@ -149,8 +149,7 @@ Partial Public Class Form1
         Dim tvnode0 As TreeNode = New TreeNode("MCU/RTU")
         Try
             ' Needs InitStation to have filled MCU_SEN first.
-            Dim LL As Integer = UBound(MCU_SEN)
-            For i As Integer = 1 To LL
+            For i As Integer = 1 To UBound(MCU_SEN)
                 ' The node key is the sensor's array index as text, so a node can be mapped back
                 ' to MCU_SEN.
                 tvnode0.Nodes.Add(CStr(i), MCU_SEN(i).MCU_NO & "-" & MCU_SEN(i).MCU_MK & "-" & MCU_SEN(i).MCU_DH & "-" & MCU_SEN(i).MCU_DH & "-" & MCU_SEN(i).CGQ_TYPE & "-" & MCU_SEN(i).CGQ_WZ)

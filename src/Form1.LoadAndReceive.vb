@@ -211,7 +211,7 @@ Partial Public Class Form1
             ' Frames under 30 characters are matched against each station's Pnum. Every station
             ' whose Pnum occurs in the frame is marked online.
             If asciiData.Length < 30 Then
-                For I = 1 To UBound(myMCU, 1) * 1
+                For I = 1 To UBound(myMCU, 1)
                     ' InStr with an empty search string returns 1, so an empty Pnum would match
                     ' every frame. Pnum must have more than one character.
                     If myMCU(I).Pnum.Length > 1 Then
@@ -261,7 +261,7 @@ Partial Public Class Form1
             End If
 
             If InStr(asciiData, "Sn") > 0 Then
-                For I = 1 To UBound(myMCU, 1) * 1
+                For I = 1 To UBound(myMCU, 1)
                     ' The station number is the 5 characters after "Sn=". For "Sn=12345,..." this
                     ' gives "12345".
                     If myMCU(I).MCU_NO = Mid(asciiData, InStr(asciiData, "Sn=") + 3, 5) Then
@@ -321,7 +321,7 @@ Partial Public Class Form1
                             stationNo = asciiData.Substring(InStr(asciiData, "ST") + 2, 10)
                         End If
 
-                        For I = 1 To UBound(myMCU, 1) * 1
+                        For I = 1 To UBound(myMCU, 1)
                             ' The id is trimmed, so padding around the id in the frame still
                             ' matches.
                             If myMCU(I).MCU_NO = stationNo.Trim Then
@@ -389,7 +389,7 @@ Partial Public Class Form1
         Try
             Dim I As Integer
             Dim cmd As OleDbCommand
-            For I = 1 To UBound(myMCU, 1) * 1
+            For I = 1 To UBound(myMCU, 1)
                 If myMCU(I).Net_IP = IP And myMCU(I).Net_Port = Port Then
                     myMCU(I).M_Time = Now
                     myMCU(I).Net_state = "不在线"

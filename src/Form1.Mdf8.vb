@@ -189,16 +189,14 @@ Partial Public Class Form1
                                     MCU_SEN(a).D_YX = "正常"
                                     If MCU_SEN(a).D_D < MCU_SEN(a).CGQ_MIN Then
                                         MCU_SEN(a).D_YX = "小于最小值"
-                                        Dim t2 As New EventHandler(AddressOf PlayWMV)
                                         ' Invoke runs PlayWMV on the form's thread and waits for
                                         ' it to finish before the row is stored.
-                                        Invoke(t2)
+                                        Invoke(New EventHandler(AddressOf PlayWMV))
                                     End If
                                     If MCU_SEN(a).D_D > MCU_SEN(a).CGQ_MAX Then
                                         MCU_SEN(a).D_YX = "大于最大值"
                                         '弹出警告
-                                        Dim t2 As New EventHandler(AddressOf PlayWMV)
-                                        Invoke(t2)
+                                        Invoke(New EventHandler(AddressOf PlayWMV))
 
                                     End If
                                 Dim cmdData As New OleDbCommand
@@ -252,14 +250,12 @@ Partial Public Class Form1
                                     MCU_SEN(a).D_YX = "正常"
                                     If MCU_SEN(a).D_D < MCU_SEN(a).CGQ_MIN Then
                                         MCU_SEN(a).D_YX = "小于最小值"
-                                        Dim t2 As New EventHandler(AddressOf PlayWMV)
-                                        Invoke(t2)
+                                        Invoke(New EventHandler(AddressOf PlayWMV))
                                     End If
                                     If MCU_SEN(a).D_D > MCU_SEN(a).CGQ_MAX Then
                                         MCU_SEN(a).D_YX = "大于最大值"
                                         '弹出警告
-                                        Dim t2 As New EventHandler(AddressOf PlayWMV)
-                                        Invoke(t2)
+                                        Invoke(New EventHandler(AddressOf PlayWMV))
 
                                     End If
                                     Dim cmdData As New OleDbCommand
@@ -311,14 +307,12 @@ Partial Public Class Form1
                                         MCU_SEN(a).D_YX = "正常"
                                         If MCU_SEN(a).D_D < MCU_SEN(a).CGQ_MIN Then
                                             MCU_SEN(a).D_YX = "小于最小值"
-                                            Dim t2 As New EventHandler(AddressOf PlayWMV)
-                                            Invoke(t2)
+                                            Invoke(New EventHandler(AddressOf PlayWMV))
                                         End If
                                         If MCU_SEN(a).D_D > MCU_SEN(a).CGQ_MAX Then
                                             MCU_SEN(a).D_YX = "大于最大值"
                                             '弹出警告
-                                            Dim t2 As New EventHandler(AddressOf PlayWMV)
-                                            Invoke(t2)
+                                            Invoke(New EventHandler(AddressOf PlayWMV))
 
                                         End If
                                         Dim cmdData As New OleDbCommand
@@ -365,14 +359,12 @@ Partial Public Class Form1
                                         MCU_SEN(a).D_YX = "正常"
                                         If MCU_SEN(a).D_D < MCU_SEN(a).CGQ_MIN Then
                                             MCU_SEN(a).D_YX = "小于最小值"
-                                            Dim t2 As New EventHandler(AddressOf PlayWMV)
-                                            Invoke(t2)
+                                            Invoke(New EventHandler(AddressOf PlayWMV))
                                         End If
                                         If MCU_SEN(a).D_D > MCU_SEN(a).CGQ_MAX Then
                                             MCU_SEN(a).D_YX = "大于最大值"
                                             '弹出警告
-                                            Dim t2 As New EventHandler(AddressOf PlayWMV)
-                                            Invoke(t2)
+                                            Invoke(New EventHandler(AddressOf PlayWMV))
 
                                         End If
                                         Dim cmdData As New OleDbCommand
@@ -450,14 +442,12 @@ Partial Public Class Form1
                                     MCU_SEN(a).D_YX = "正常"
                                     If MCU_SEN(a).D_D < MCU_SEN(a).CGQ_MIN Then
                                         MCU_SEN(a).D_YX = "小于最小值"
-                                        Dim t2 As New EventHandler(AddressOf PlayWMV)
-                                        Invoke(t2)
+                                        Invoke(New EventHandler(AddressOf PlayWMV))
                                     End If
                                     If MCU_SEN(a).D_D > MCU_SEN(a).CGQ_MAX Then
                                         MCU_SEN(a).D_YX = "大于最大值"
                                         '弹出警告
-                                        Dim t2 As New EventHandler(AddressOf PlayWMV)
-                                        Invoke(t2)
+                                        Invoke(New EventHandler(AddressOf PlayWMV))
 
                                     End If
                                 End If
@@ -535,13 +525,11 @@ Partial Public Class Form1
                                     MCU_SEN(a).D_YX = "正常"
                                     If MCU_SEN(a).D_D < MCU_SEN(a).CGQ_MIN Then
                                         MCU_SEN(a).D_YX = "小于最小值"
-                                        Dim t2 As New EventHandler(AddressOf PlayWMV)
-                                        Invoke(t2)
+                                        Invoke(New EventHandler(AddressOf PlayWMV))
                                     End If
                                     If MCU_SEN(a).D_D > MCU_SEN(a).CGQ_MAX Then
                                         MCU_SEN(a).D_YX = "大于最大值"
-                                        Dim t2 As New EventHandler(AddressOf PlayWMV)
-                                        Invoke(t2)
+                                        Invoke(New EventHandler(AddressOf PlayWMV))
 
                                     End If
                                 End If
@@ -593,14 +581,12 @@ Partial Public Class Form1
                                     MCU_SEN(a).D_YX = "正常"
                                     If MCU_SEN(a).D_D < MCU_SEN(a).CGQ_MIN Then
                                         MCU_SEN(a).D_YX = "小于最小值"
-                                        Dim t2 As New EventHandler(AddressOf PlayWMV)
-                                        Invoke(t2)
+                                        Invoke(New EventHandler(AddressOf PlayWMV))
                                     End If
                                     If MCU_SEN(a).D_D > MCU_SEN(a).CGQ_MAX Then
                                         MCU_SEN(a).D_YX = "大于最大值"
                                         '弹出警告
-                                        Dim t2 As New EventHandler(AddressOf PlayWMV)
-                                        Invoke(t2)
+                                        Invoke(New EventHandler(AddressOf PlayWMV))
 
                                     End If
                                     Dim cmdData As New OleDbCommand

@@ -299,7 +299,6 @@ Partial Public Class Form1
         Try
             Dim SQL As String
 
-            SQL = "select * from s_data where mcu_no in('0000000003','0000000004') and mcu_mk='ZX'"
             SQL = "select * from s_data "
             DA = New OleDb.OleDbDataAdapter(SQL, CONN)
             DS = New DataSet

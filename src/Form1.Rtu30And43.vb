@@ -14,13 +14,11 @@ Partial Public Class Form1
     Public Sub DO_43(ByVal mcu_no As String, ByVal Dstr As String)
         Try
 
-            Dim s As String
             Dim i As Integer
             ' Keeps everything from 11 characters after the start of mcu_no. If mcu_no is found
             ' at 1-based position 5, the kept text starts at 0-based 15. If mcu_no is absent,
             ' InStr gives 0 and only the first 10 characters are dropped.
-            s = Dstr.Substring(InStr(Dstr, mcu_no) + 10, Dstr.Length - (InStr(Dstr, mcu_no) + 10))
-            Dstr = s
+            Dstr = Dstr.Substring(InStr(Dstr, mcu_no) + 10, Dstr.Length - (InStr(Dstr, mcu_no) + 10))
 
             i = 0
             ' InStr returns the first match anywhere in the text, so a tag must not appear

@@ -316,7 +316,7 @@ Partial Public Class Form1
                     ' MCU_Index must contain a "-". ARR(1) is the key prefix, and "WD" selects the
                     ' temperature path. Without a "-", the exception stops all remaining sensors
                     ' and the grid refresh.
-                    ARR = (MCU_SEN(Z).MCU_Index).Split("-")
+                    ARR = MCU_SEN(Z).MCU_Index.Split("-")
                     i = InStr(Dstr, ARR(1) & MCU_SEN(Z).MCU_DH)
                     If i > 0 Then '@LDJD0101    3.3762V
                         ' This takes everything after the key plus one separator character to the

@@ -63,7 +63,7 @@ Partial Public Class Form1
             If myData.Length > 150 Then
                 ' Invoke runs InitGrid on the form's thread and blocks this caller until it
                 ' returns.
-                Me.Invoke((New EventHandler(AddressOf InitGrid)))
+                Me.Invoke(New EventHandler(AddressOf InitGrid))
             End If
 
         Catch ex As Exception
@@ -122,7 +122,7 @@ Partial Public Class Form1
             End Select
             ' This tests the raw frame length, not the trimmed data as RTU_check does.
             If Dstr.Length > 150 Then
-                Me.Invoke((New EventHandler(AddressOf InitGrid)))
+                Me.Invoke(New EventHandler(AddressOf InitGrid))
             End If
             ' Any exception above jumps to Catch, so a frame that fails to parse is neither
             ' acknowledged nor stored.
@@ -259,7 +259,6 @@ Partial Public Class Form1
         '02#同时输出的故障总数
         '03#最大故障数
         '04#脉冲间隔时间          
-        Dim DD As String
         Dim TDstr As String
         Dim FZ As String
         Dim i As Integer
@@ -267,8 +266,7 @@ Partial Public Class Form1
         Try
             ' Skips 11 characters from where the unit number's text starts and keeps the rest. If
             ' the number is not found, InStr returns 0 and the slice starts at index 10.
-            DD = Dstr.Substring(InStr(Dstr, mcu_no) + 10, Dstr.Length - (InStr(Dstr, mcu_no) + 10))
-            TDstr = DD
+            TDstr = Dstr.Substring(InStr(Dstr, mcu_no) + 10, Dstr.Length - (InStr(Dstr, mcu_no) + 10))
             ' Order matters here. Every key that is found overwrites DataStr, so the last key in
             ' this list that appears decides the final value.
             i = 0

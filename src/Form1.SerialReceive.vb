@@ -32,7 +32,7 @@ Partial Public Class Form1
                 PortCloseTime = 0
                 ' Each byte takes three characters, "XX ".
                 For idx = 1 To Len(hexData) - 1 Step 3
-                    asciiData &= CStr(Chr(CInt("&H" & Trim(Mid(hexData, idx, 3)))))
+                    asciiData &= Chr(CInt("&H" & Trim(Mid(hexData, idx, 3))))
                 Next
                 If checkSerial_str Then My.Forms.MCU_SET_CZ.DataStr = asciiData
                 DataStr = hexData
