@@ -388,21 +388,19 @@ Partial Public Class Form1
             Dim SendStr As String
             Dim strTime As String
             strTime = Now.ToString("yyMMddHHmmss")
-            ' Chr("&H02") relies on implicit conversion of the hex-literal string to the number 2.
-            SendStr = myMCU(index).MCU_NO & RTU_ZXZBH & "0451308010" & Chr("&H02") & "0001" & strTime
+            SendStr = myMCU(index).MCU_NO & RTU_ZXZBH & "0451308010" & Chr(&H2) & "0001" & strTime
             ' The frame is 0x01, one byte per payload character, 0x05, then four CRC characters.
             ' Dim sets the upper bound to Length + 5, so a 30-character payload makes a 36-byte
             ' frame.
             Dim ADU(SendStr.Length + 5) As Byte
             Dim crc As String
-            ' "&H01" is converted implicitly to the byte value 1.
-            ADU(0) = "&H01"
+            ADU(0) = &H1
             For I As Integer = 1 To SendStr.Length
                 ' Every payload character must be single-byte. Asc of a wider character exceeds
                 ' 255, the Byte assignment overflows, and nothing is sent.
                 ADU(I) = Asc(Mid(SendStr, I, 1))
             Next
-            ADU(SendStr.Length + 1) = "&H05"
+            ADU(SendStr.Length + 1) = &H5
             ' The CRC is computed from the buffer before its last four slots are filled. Only the
             ' first four characters of the returned string are used.
             crc = CRC16(ADU, 0, SendStr.Length + 2)
@@ -443,15 +441,15 @@ Partial Public Class Form1
                     ' digits. This expression must match the tail appended on the next line. For
                     ' example, SD "1", JG "5" and DH "10" give 4+12+1+1+3+1+1+2 = 25, sent as
                     ' "19". The count must stay at most 255 so that X2 gives exactly two digits.
-                    KS = ("ffff" & strTime & SD & Chr("&H20") & "DRN" & JG & Chr("&H20") & DH).Length
-                    SendStr = myMCU(I).MCU_NO & myMCU(I).MCU_ZXZBH & "04513880" & KS.ToString("X2") & Chr("&H02") & "ffff" & strTime & SD & Chr("&H20") & "DRN" & JG & Chr("&H20") & DH
+                    KS = ("ffff" & strTime & SD & Chr(&H20) & "DRN" & JG & Chr(&H20) & DH).Length
+                    SendStr = myMCU(I).MCU_NO & myMCU(I).MCU_ZXZBH & "04513880" & KS.ToString("X2") & Chr(&H2) & "ffff" & strTime & SD & Chr(&H20) & "DRN" & JG & Chr(&H20) & DH
 
                     ReDim ADU(SendStr.Length + 5)
-                    ADU(0) = "&H01"
+                    ADU(0) = &H1
                     For J As Integer = 1 To SendStr.Length
                         ADU(J) = Asc(Mid(SendStr, J, 1))
                     Next
-                    ADU(SendStr.Length + 1) = "&H05"
+                    ADU(SendStr.Length + 1) = &H5
                     crc = CRC16(ADU, 0, SendStr.Length + 2)
                     ADU(SendStr.Length + 2) = Asc(Mid(crc, 1, 1))
                     ADU(SendStr.Length + 3) = Asc(Mid(crc, 2, 1))
@@ -490,14 +488,14 @@ Partial Public Class Form1
                     End If
                     ' Apart from the unit number, centre number and current local time, the header
                     ' and body are fixed.
-                    SendStr = myMCU(I).MCU_NO & myMCU(I).MCU_ZXZBH & "0451378010" & Chr("&H02") & "0001" & strTime
+                    SendStr = myMCU(I).MCU_NO & myMCU(I).MCU_ZXZBH & "0451378010" & Chr(&H2) & "0001" & strTime
 
                     ReDim ADU(SendStr.Length + 5)
-                    ADU(0) = "&H01"
+                    ADU(0) = &H1
                     For J As Integer = 1 To SendStr.Length
                         ADU(J) = Asc(Mid(SendStr, J, 1))
                     Next
-                    ADU(SendStr.Length + 1) = "&H05"
+                    ADU(SendStr.Length + 1) = &H5
                     crc = CRC16(ADU, 0, SendStr.Length + 2)
                     ADU(SendStr.Length + 2) = Asc(Mid(crc, 1, 1))
                     ADU(SendStr.Length + 3) = Asc(Mid(crc, 2, 1))

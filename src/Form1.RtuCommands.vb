@@ -30,15 +30,15 @@ Partial Public Class Form1
                     ' only sets a minimum width, so a BW over 239 characters makes the field three
                     ' digits and shifts every later offset.
                     Dim size As Integer = ("0000" & str & BW).Length
-                    SendStr = mcu_no & myMCU(i).MCU_ZXZBH & "04514280" & size.ToString("X2") & Chr("&H02") & "0000" & str & BW
+                    SendStr = mcu_no & myMCU(i).MCU_ZXZBH & "04514280" & size.ToString("X2") & Chr(&H2) & "0000" & str & BW
                     ' The upper bound is Length + 5, giving Length + 6 bytes: the start byte, one
                     ' byte per text character, the &H05 marker and four check characters.
                     ReDim SendBuffer(SendStr.Length + 5)
-                    SendBuffer(0) = "&H01"
+                    SendBuffer(0) = &H1
                     For j = 1 To SendStr.Length
                         SendBuffer(j) = Asc(Mid(SendStr, j, 1))
                     Next
-                    SendBuffer(SendStr.Length + 1) = "&H05"
+                    SendBuffer(SendStr.Length + 1) = &H5
                     ' The check covers bytes 0 through Length + 1, which is the start byte, the
                     ' text and the marker, but not the check characters themselves.
                     Str2 = CRC16(SendBuffer, 0, SendStr.Length + 2)
@@ -83,13 +83,13 @@ Partial Public Class Form1
 
                     ' Unlike Write_Para, the length field here is the fixed "13" and is not
                     ' computed from BW.
-                    SendStr = mcu_no & myMCU(i).MCU_ZXZBH & "0451438013" & Chr("&H02") & "0000" & str & BW
+                    SendStr = mcu_no & myMCU(i).MCU_ZXZBH & "0451438013" & Chr(&H2) & "0000" & str & BW
                     ReDim SendBuffer(SendStr.Length + 5)
-                    SendBuffer(0) = "&H01"
+                    SendBuffer(0) = &H1
                     For j = 1 To SendStr.Length
                         SendBuffer(j) = Asc(Mid(SendStr, j, 1))
                     Next
-                    SendBuffer(SendStr.Length + 1) = "&H05"
+                    SendBuffer(SendStr.Length + 1) = &H5
 
                     Str2 = CRC16(SendBuffer, 0, SendStr.Length + 2)
                     SendBuffer(SendStr.Length + 2) = Asc(Mid(Str2, 1, 1))
@@ -125,13 +125,13 @@ Partial Public Class Form1
                     str = t
                     ' The caller's t is sent as given in place of the current time stamp. Its
                     ' length and format are not checked.
-                    SendStr = mcu_no & myMCU(i).MCU_ZXZBH & "04514A8010" & Chr("&H02") & "0000" & str
+                    SendStr = mcu_no & myMCU(i).MCU_ZXZBH & "04514A8010" & Chr(&H2) & "0000" & str
                     ReDim SendBuffer(SendStr.Length + 5)
-                    SendBuffer(0) = "&H01"
+                    SendBuffer(0) = &H1
                     For j = 1 To SendStr.Length
                         SendBuffer(j) = Asc(Mid(SendStr, j, 1))
                     Next
-                    SendBuffer(SendStr.Length + 1) = "&H05"
+                    SendBuffer(SendStr.Length + 1) = &H5
                     Str2 = CRC16(SendBuffer, 0, SendStr.Length + 2)
                     SendBuffer(SendStr.Length + 2) = Asc(Mid(Str2, 1, 1))
                     SendBuffer(SendStr.Length + 3) = Asc(Mid(Str2, 2, 1))
@@ -166,13 +166,13 @@ Partial Public Class Form1
                         myMCU(i).MCU_ZXZBH = "01"
                     End If
                     str = Now.ToString("yyMMddHHmmss")
-                    SendStr = mcu_no & myMCU(i).MCU_ZXZBH & "0451518010" & Chr("&H02") & "0000" & str
+                    SendStr = mcu_no & myMCU(i).MCU_ZXZBH & "0451518010" & Chr(&H2) & "0000" & str
                     ReDim SendBuffer(SendStr.Length + 5)
-                    SendBuffer(0) = "&H01"
+                    SendBuffer(0) = &H1
                     For j = 1 To SendStr.Length
                         SendBuffer(j) = Asc(Mid(SendStr, j, 1))
                     Next
-                    SendBuffer(SendStr.Length + 1) = "&H05"
+                    SendBuffer(SendStr.Length + 1) = &H5
                     Str2 = CRC16(SendBuffer, 0, SendStr.Length + 2)
                     SendBuffer(SendStr.Length + 2) = Asc(Mid(Str2, 1, 1))
                     SendBuffer(SendStr.Length + 3) = Asc(Mid(Str2, 2, 1))
@@ -204,13 +204,13 @@ Partial Public Class Form1
             str = Now.ToString("yyMMddHHmmss")
             ' The station code comes from the form-wide RTU_ZXZBH rather than from the device
             ' entry, and it is not defaulted when empty.
-            SendStr = RTU(index).NO & RTU_ZXZBH & "0451528014" & Chr("&H02") & "0000" & str & "0102"
+            SendStr = RTU(index).NO & RTU_ZXZBH & "0451528014" & Chr(&H2) & "0000" & str & "0102"
             ReDim SendBuffer(SendStr.Length + 5)
-            SendBuffer(0) = "&H01"
+            SendBuffer(0) = &H1
             For j = 1 To SendStr.Length
                 SendBuffer(j) = Asc(Mid(SendStr, j, 1))
             Next
-            SendBuffer(SendStr.Length + 1) = "&H05"
+            SendBuffer(SendStr.Length + 1) = &H5
 
             Dim Str2 = CRC16(SendBuffer, 0, SendStr.Length + 2)
             SendBuffer(SendStr.Length + 2) = Asc(Mid(Str2, 1, 1))
@@ -248,13 +248,13 @@ Partial Public Class Form1
             Dim SendBuffer() As Byte
             str = Now.ToString("yyMMddHHmmss")
             ' For example, ML "0312" is sent as "03", a space and "12".
-            SendStr = RTU(index).NO & RTU_ZXZBH & "0451528016" & Chr("&H02") & "0000" & str & MNo.ToString("00") & Chr("&H20") & MI.ToString("00")
+            SendStr = RTU(index).NO & RTU_ZXZBH & "0451528016" & Chr(&H2) & "0000" & str & MNo.ToString("00") & Chr(&H20) & MI.ToString("00")
             ReDim SendBuffer(SendStr.Length + 5)
-            SendBuffer(0) = "&H01"
+            SendBuffer(0) = &H1
             For j = 1 To SendStr.Length
                 SendBuffer(j) = Asc(Mid(SendStr, j, 1))
             Next
-            SendBuffer(SendStr.Length + 1) = "&H05"
+            SendBuffer(SendStr.Length + 1) = &H5
 
             Dim Str2 = CRC16(SendBuffer, 0, SendStr.Length + 2)
             SendBuffer(SendStr.Length + 2) = Asc(Mid(Str2, 1, 1))

@@ -157,16 +157,16 @@ Partial Public Class Form1
                     ' and used in the reply.
                     If myMCU(I).MCU_ZXZBH = "" Then myMCU(I).MCU_ZXZBH = "01"
                     myDate = Now.ToString("yyMMddHHmmss")
-                    myData = mcu_no & myMCU(I).MCU_ZXZBH & "0451378010" & Chr(CInt("&H02")) & "0000" & myDate
+                    myData = mcu_no & myMCU(I).MCU_ZXZBH & "0451378010" & Chr(&H2) & "0000" & myDate
                     ' Array bounds are inclusive, so this holds Length + 6 bytes: 0x01, the
                     ' payload, 0x03 and four checksum characters. A 10-character unit number gives
                     ' a 39-character payload and a 45-byte frame.
                     Dim data(myData.Length + 5) As Byte
-                    data(0) = CByte("&H01")
+                    data(0) = &H1
                     For i2 = 1 To myData.Length
                         data(i2) = Asc(Mid(myData, i2, 1))
                     Next
-                    data(myData.Length + 1) = CByte("&H03")
+                    data(myData.Length + 1) = &H3
                     ' CRC16 is passed the first Length + 2 bytes, from the 0x01 through the 0x03.
                     ' Its result needs at least four characters, because Asc of an empty Mid
                     ' throws.
